@@ -1718,6 +1718,9 @@ Public Class FrmGroceryList
         Dim lngStartStoreID, lngNewStoreID As Long
         Dim objFileDepartments As CFileDepartments
 
+        ' On the first start there is no store yet, so the new store is made on a fresh CStore.
+        If objCurrentStore Is Nothing Then objCurrentStore = New CStore(objFileStoreItems)
+
         'save start store id for undo
         lngStartStoreID = objCurrentStore.lngID
 
