@@ -18,7 +18,12 @@ Public Class FrmAbout
     End Sub
 
     Private Sub LinkLabel1_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked
-        System.Diagnostics.Process.Start(e.Link.LinkData.ToString)
+        Try
+            System.Diagnostics.Process.Start(e.Link.LinkData.ToString)
+        Catch ex As System.ComponentModel.Win32Exception
+            ' Mono 6 on Linux cannot shell-open a link, so it goes to the desktop's opener.
+            System.Diagnostics.Process.Start("xdg-open", e.Link.LinkData.ToString)
+        End Try
     End Sub
 
 

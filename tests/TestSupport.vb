@@ -109,10 +109,6 @@ Public Module TestSupport
         File.WriteAllText(Path.Combine(DataDirectory, "StoreItems.txt"), "")
     End Sub
 
-    Public Function ReadData(ByVal fileName As String) As String
-        Return File.ReadAllText(Path.Combine(DataDirectory, fileName))
-    End Function
-
     ''' <summary>
     ''' Opens the main window as the program does, waiting out the demo splash's countdown and
     ''' then clicking Continue.
