@@ -153,9 +153,9 @@ Public Class CUndo
     End Sub
     '
     Private Sub UndoStoreItemAdd()
-        ' If the item's department is on screen, it is selected and removed through the form's
-        ' delete handler so the view updates too. Otherwise only the store data changes.
-        If m_lngDeptID = m_frmGroceryList.cboDepts.SelectedValue Then
+        ' If the item's department, or All, is on screen, it is selected and removed through the
+        ' form's delete handler so the view updates too. Otherwise only the store data changes.
+        If m_lngDeptID = m_frmGroceryList.cboDepts.SelectedValue OrElse m_frmGroceryList.cboDepts.SelectedValue = -1 Then
             'remove from storeitems list
             m_frmGroceryList.StoreItemsSelectItem(m_lngItemID)
             m_frmGroceryList.HandleStoreItemDelete()
@@ -193,7 +193,7 @@ Public Class CUndo
 
         ' The restored department may differ from the one shown. The row is updated, re-added if
         ' the edit had moved it away, or removed.
-        If m_lngDeptID = m_frmGroceryList.cboDepts.SelectedValue Then
+        If m_lngDeptID = m_frmGroceryList.cboDepts.SelectedValue OrElse m_frmGroceryList.cboDepts.SelectedValue = -1 Then
             If m_frmGroceryList.StoreItemsItemExists(lngStoreItemID) Then
                 m_frmGroceryList.StoreItemsUpdateItem(lngStoreItemID, _
                 m_strItemName, m_decItemPrice, m_strPackageType)

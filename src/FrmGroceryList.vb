@@ -198,8 +198,9 @@ Public Class FrmGroceryList
 
 
     ''' <summary>
-    ''' The old values are read from the store and handed to undo before UpdateItem overwrites them.
-    ''' Swapping those steps would make undo restore the edited values.
+    ''' The old values are read from the store before UpdateItem overwrites them, and handed to undo
+    ''' once the views are refreshed. Reading them after UpdateItem would make undo restore the
+    ''' edited values.
     ''' </summary>
     Private Sub HandleStoreItemEdit()
 
@@ -239,8 +240,6 @@ Public Class FrmGroceryList
                 'save for undo
                 objCurrentStore.GetItem(lngItemID, strOldItemName, decOldPrice, lngOldDept, strOldPackageType, blnOldSoldByWeight)
 
-                objUndo.SaveStoreItemEdit(lngItemID, strOldItemName, decOldPrice, lngOldDept, strOldPackageType, blnOldSoldByWeight, objFrmAddEditStoreItem.chkUpdateListPrice.Checked)
-
                 objCurrentStore.UpdateItem(lngItemID, strItem, decPrice, lngDept, strPackageType, blnSoldByWeight)
 
 
@@ -268,6 +267,9 @@ Public Class FrmGroceryList
                     ListItemsUpdateItem(lngItemID, objItem.lngListItemID, objItem.strDeptName, objItem.strName, objItem.dblQuantity, objItem.decExtendedPrice, objItem.strPackageType)
                 End If
 
+                ' Saved last, after the views are refilled and rows selected, since those
+                ' selection changes record not-undoable entries.
+                objUndo.SaveStoreItemEdit(lngItemID, strOldItemName, decOldPrice, lngOldDept, strOldPackageType, blnOldSoldByWeight, objFrmAddEditStoreItem.chkUpdateListPrice.Checked)
             End If
             objFrmAddEditStoreItem.Dispose()
 
