@@ -576,4 +576,36 @@ Public Class MainWindowTests
              End Sub)
     End Sub
 
+    ''' <summary>
+    ''' Job 30, Help > Help Topics: Mono hands the help file to the program MONO_HELP_VIEWER names;
+    ''' it gets the built GroceryList.chm beside the program.
+    ''' </summary>
+    <Fact>
+    Public Sub HelpTopics_OpensTheBuiltChm()
+        Dim folder As String = Path.Combine(Path.GetTempPath(), "grocery-help")
+        Dim record As String = Path.Combine(folder, "opened.txt")
+        Dim viewer As String = Path.Combine(folder, "viewer")
+        Directory.CreateDirectory(folder)
+        If File.Exists(record) Then File.Delete(record)
+        File.WriteAllText(viewer, "#!/bin/sh" & vbLf & "cd ""$(dirname ""$1"")"" 2>/dev/null; echo ""$(pwd)/$(basename ""$1"")"" > '" & record & "'" & vbLf)
+        Process.Start("chmod", "+x " & viewer).WaitForExit()
+        Dim oldDirectory As String = Environment.CurrentDirectory
+        Environment.SetEnvironmentVariable("MONO_HELP_VIEWER", viewer)
+        ' The start command runs the program from its own folder.
+        Environment.CurrentDirectory = Path.GetDirectoryName(New Uri(GetType(FrmGroceryList).Assembly.CodeBase).LocalPath)
+        Try
+            OnUi(Sub() w.miContents.PerformClick())
+            For i As Integer = 1 To 50
+                If File.Exists(record) AndAlso File.ReadAllText(record).Length > 0 Then Exit For
+                Threading.Thread.Sleep(100)
+            Next
+        Finally
+            Environment.CurrentDirectory = oldDirectory
+            Environment.SetEnvironmentVariable("MONO_HELP_VIEWER", Nothing)
+        End Try
+        Dim opened As String = File.ReadAllText(record).Trim()
+        Assert.Equal("GroceryList.chm", Path.GetFileName(opened))
+        Assert.Equal("ITSF", Text.Encoding.ASCII.GetString(File.ReadAllBytes(opened), 0, 4))
+    End Sub
+
 End Class
