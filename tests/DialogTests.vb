@@ -213,28 +213,19 @@ Public Class DialogTests
     ''' <summary>Job 31, Help > About: the link opens with Process.Start.</summary>
     <Fact>
     Public Sub About_LinkOpensThroughTheDesktopOpener()
-        Dim bin As String = Path.Combine(Path.GetTempPath(), "grocery-opener")
-        Dim record As String = Path.Combine(bin, "opened.txt")
-        Directory.CreateDirectory(bin)
-        If File.Exists(record) Then File.Delete(record)
-        File.WriteAllText(Path.Combine(bin, "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$1"" > '" & record & "'" & vbLf)
-        Process.Start("chmod", "+x " & Path.Combine(bin, "xdg-open")).WaitForExit()
+        Dim opener As String = RecordingCommand("xdg-open", "echo ""$1""")
         Dim oldPath As String = Environment.GetEnvironmentVariable("PATH")
-        Environment.SetEnvironmentVariable("PATH", bin & ":" & oldPath)
+        Environment.SetEnvironmentVariable("PATH", Path.GetDirectoryName(opener) & ":" & oldPath)
         Try
             OnUi(Sub()
                      Dim frm As New FrmAbout
                      CallPrivate(frm, "LinkLabel1_LinkClicked", frm.LinkLabel1, New LinkLabelLinkClickedEventArgs(frm.LinkLabel1.Links(0)))
                      frm.Dispose()
                  End Sub)
-            For i As Integer = 1 To 50
-                If File.Exists(record) Then Exit For
-                Threading.Thread.Sleep(100)
-            Next
-            Assert.Equal("www.devstudio.example", File.ReadAllText(record).Trim())
         Finally
             Environment.SetEnvironmentVariable("PATH", oldPath)
         End Try
+        Assert.Equal("www.devstudio.example", WaitForRecord(opener))
     End Sub
 
 End Class

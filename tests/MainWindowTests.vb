@@ -48,6 +48,24 @@ Public Class MainWindowTests
         Return w.objCurrentList.lngGetStoreItemListItemID(lngItemID)
     End Function
 
+    ''' <summary>Store > Open, choosing that store in FrmLoadStore.</summary>
+    Private Sub OpenStore(ByVal lngStoreID As Long)
+        WhenShown(Of FrmLoadStore)(Sub(f)
+                                       f.cboStores.SelectedValue = lngStoreID
+                                       f.btnOk.PerformClick()
+                                   End Sub)
+        w.miStoreOpen.PerformClick()
+    End Sub
+
+    ''' <summary>List > Open, choosing that list in FrmLoadList.</summary>
+    Private Sub OpenList(ByVal lngListID As Long)
+        WhenShown(Of FrmLoadList)(Sub(f)
+                                      f.cboLists.SelectedValue = lngListID
+                                      f.btnOk.PerformClick()
+                                  End Sub)
+        w.miListOpen.PerformClick()
+    End Sub
+
     Private Function ShownItems(ByVal view As ListView, ByVal intColumn As Integer) As String()
         Return view.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(intColumn).Text).ToArray()
     End Function
@@ -79,11 +97,7 @@ Public Class MainWindowTests
                  w.objCurrentStore.Save()
                  Dim lngAlphaID As Long = w.objCurrentStore.lngID
                  FreshStore()
-                 WhenShown(Of FrmLoadStore)(Sub(f)
-                                                f.cboStores.SelectedValue = lngAlphaID
-                                                f.btnOk.PerformClick()
-                                            End Sub)
-                 w.miStoreOpen.PerformClick()
+                 OpenStore(lngAlphaID)
                  Assert.Equal(lngAlphaID, w.objCurrentStore.lngID)
                  Assert.Equal("Alpha Open", w.txtStoreName.Text)
                  Assert.Equal(lngAlphaID, w.objCurrentList.lngStoreID)
@@ -249,11 +263,7 @@ Public Class MainWindowTests
                  Dim lngFirstListID As Long = w.objCurrentList.lngID
                  AddToList(AddStoreItem("Eggs", 2D, lngDeptID))
                  w.miListNew.PerformClick()
-                 WhenShown(Of FrmLoadList)(Sub(f)
-                                               f.cboLists.SelectedValue = lngFirstListID
-                                               f.btnOk.PerformClick()
-                                           End Sub)
-                 w.miListOpen.PerformClick()
+                 OpenList(lngFirstListID)
                  Assert.Equal(lngFirstListID, w.objCurrentList.lngID)
                  Assert.Equal(New String() {"Eggs"}, ShownItems(w.lvwListItems, 1))
                  Assert.Equal("1", w.txtItems.Text)
@@ -507,11 +517,7 @@ Public Class MainWindowTests
                  Assert.False(New CSavedStores(w.objFileStoreItems).Exists(lngSecondID))
 
                  Dim lngOtherID As Long = New CSavedStores(w.objFileStoreItems).objGetStores().Cast(Of CStore).First(Function(s) s.lngID <> lngFirstID).lngID
-                 WhenShown(Of FrmLoadStore)(Sub(f)
-                                                f.cboStores.SelectedValue = lngOtherID
-                                                f.btnOk.PerformClick()
-                                            End Sub)
-                 w.miStoreOpen.PerformClick()
+                 OpenStore(lngOtherID)
                  Assert.Equal(lngOtherID, w.objCurrentStore.lngID)
                  w.miUndo.PerformClick()
                  Assert.Equal(lngFirstID, w.objCurrentStore.lngID)
@@ -532,11 +538,7 @@ Public Class MainWindowTests
 
                  w.miListNew.PerformClick()
                  Dim lngThirdListID As Long = w.objCurrentList.lngID
-                 WhenShown(Of FrmLoadList)(Sub(f)
-                                               f.cboLists.SelectedValue = lngFirstListID
-                                               f.btnOk.PerformClick()
-                                           End Sub)
-                 w.miListOpen.PerformClick()
+                 OpenList(lngFirstListID)
                  Assert.Equal(lngFirstListID, w.objCurrentList.lngID)
                  w.miUndo.PerformClick()
                  Assert.Equal(lngThirdListID, w.objCurrentList.lngID)
@@ -582,28 +584,18 @@ Public Class MainWindowTests
     ''' </summary>
     <Fact>
     Public Sub HelpTopics_OpensTheBuiltChm()
-        Dim folder As String = Path.Combine(Path.GetTempPath(), "grocery-help")
-        Dim record As String = Path.Combine(folder, "opened.txt")
-        Dim viewer As String = Path.Combine(folder, "viewer")
-        Directory.CreateDirectory(folder)
-        If File.Exists(record) Then File.Delete(record)
-        File.WriteAllText(viewer, "#!/bin/sh" & vbLf & "cd ""$(dirname ""$1"")"" 2>/dev/null; echo ""$(pwd)/$(basename ""$1"")"" > '" & record & "'" & vbLf)
-        Process.Start("chmod", "+x " & viewer).WaitForExit()
+        Dim viewer As String = RecordingCommand("viewer", "cd ""$(dirname ""$1"")"" 2>/dev/null; echo ""$(pwd)/$(basename ""$1"")""")
         Dim oldDirectory As String = Environment.CurrentDirectory
         Environment.SetEnvironmentVariable("MONO_HELP_VIEWER", viewer)
         ' The start command runs the program from its own folder.
         Environment.CurrentDirectory = Path.GetDirectoryName(New Uri(GetType(FrmGroceryList).Assembly.CodeBase).LocalPath)
         Try
             OnUi(Sub() w.miContents.PerformClick())
-            For i As Integer = 1 To 50
-                If File.Exists(record) AndAlso File.ReadAllText(record).Length > 0 Then Exit For
-                Threading.Thread.Sleep(100)
-            Next
         Finally
             Environment.CurrentDirectory = oldDirectory
             Environment.SetEnvironmentVariable("MONO_HELP_VIEWER", Nothing)
         End Try
-        Dim opened As String = File.ReadAllText(record).Trim()
+        Dim opened As String = WaitForRecord(viewer)
         Assert.Equal("GroceryList.chm", Path.GetFileName(opened))
         Assert.Equal("ITSF", Text.Encoding.ASCII.GetString(File.ReadAllBytes(opened), 0, 4))
     End Sub

@@ -92,6 +92,31 @@ Public Module TestSupport
         Return target.GetType().GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(target, args)
     End Function
 
+    ''' <summary>
+    ''' Writes an executable shell script, in a folder of its own, that sends the output of the
+    ''' given shell line to a record WaitForRecord reads.
+    ''' </summary>
+    Public Function RecordingCommand(ByVal name As String, ByVal shellLine As String) As String
+        Dim folder As String = Path.Combine(Path.GetTempPath(), "grocery-" & name)
+        Dim command As String = Path.Combine(folder, name)
+        Directory.CreateDirectory(folder)
+        If File.Exists(command & ".out") Then File.Delete(command & ".out")
+        File.WriteAllText(command, "#!/bin/sh" & vbLf & shellLine & " > '" & command & ".out'" & vbLf)
+        Process.Start("chmod", "+x " & command).WaitForExit()
+        Return command
+    End Function
+
+    ''' <summary>
+    ''' What the recording command wrote, once it has run (waiting up to five seconds).
+    ''' </summary>
+    Public Function WaitForRecord(ByVal command As String) As String
+        For i As Integer = 1 To 50
+            If File.Exists(command & ".out") AndAlso New FileInfo(command & ".out").Length > 0 Then Exit For
+            Thread.Sleep(100)
+        Next
+        Return File.ReadAllText(command & ".out").Trim()
+    End Function
+
     Public ReadOnly Property DataDirectory As String
         Get
             Return Path.Combine(Application.StartupPath, "Data")
