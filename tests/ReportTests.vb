@@ -47,11 +47,10 @@ Public Class ReportTests
     <Fact>
     Public Sub Print_WritesThePdfOfTheList()
         Dim objList As CList = ListOf(3)
-        Dim pdfFolder As String = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
+        Dim pdfFolder As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
         Dim started As Date = Now.AddSeconds(-1)
         OnUi(Sub()
                  Dim objReport As New CRptFxGroceryList(objList, False)
-                 objReport.pDoc.DocumentName = "grocery-print-test"
                  objReport.pDoc.Print()
              End Sub)
         Dim printed As String = Nothing
