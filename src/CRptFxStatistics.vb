@@ -67,7 +67,7 @@ Public Class CRptFxStatistics
         'assumes reportData will always create 1 table with 1 row
         secondLineY += write.WriteText("Grocery List Statistics", font1, blackBrush, strFormat, lngCurX + 150, secondLineY, 500, False, e)
         secondLineY += write.WriteText("Created on " + DateTime.Now.ToShortDateString, font4, blackBrush, strFormat, lngCurX + 20, secondLineY, 500, False, e)
-        secondLineY += write.WriteText("Includes lists from " & beginDate.ToShortDateString & " to " & endDate.ToShortDateString, font4, blackBrush, strFormat, lngCurX + 20, secondLineY, 500, False, e)
+        secondLineY += write.WriteText("Includes lists from " & beginDate.ToShortDateString & " to " & endDate.AddDays(-1).ToShortDateString, font4, blackBrush, strFormat, lngCurX + 20, secondLineY, 500, False, e)
 
         secondLineY += 10
 

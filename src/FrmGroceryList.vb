@@ -631,11 +631,11 @@ Public Class FrmGroceryList
 
             objCurrentStore.HideItem(lngItemID)
 
+            lngStoreItemsCount = lngStoreItemsCount - 1
+
             ClearSearch()
 
             FillStoreItemsDept(cboDepts.SelectedValue)
-
-            lngStoreItemsCount = lngStoreItemsCount - 1
 
 
             objUndo.SaveDeleteStoreItem(lngItemID, cboDepts.SelectedValue)

@@ -190,7 +190,7 @@ Public Class MainWindowTests
              End Sub)
     End Sub
 
-    ''' <summary>Job 9, Store > Delete Item: the item is hidden.</summary>
+    ''' <summary>Job 9, Store > Delete Item: the item is hidden, and " All" counts what is left.</summary>
     <Fact>
     Public Sub StoreDeleteItem_HidesTheItem()
         OnUi(Sub()
@@ -200,6 +200,8 @@ Public Class MainWindowTests
                  w.StoreItemsSelectItem(lngGoneID)
                  w.miStoreDeleteItem.PerformClick()
                  Assert.Equal(New String() {"Keep"}, ShownItems(w.lvwStoreItems, 0))
+                 CallPrivate(w, "txtSearchBox_KeyUp", w.txtSearchBox, New KeyEventArgs(Keys.K))
+                 Assert.Equal("Showing 1 of 1 items", w.lblStoreShowing.Text)
                  Assert.Equal(New Long() {lngKeepID}, w.objFileStoreItems.a_GetStoreItemIDsShown(w.objCurrentStore.lngID))
                  Assert.Equal(2, w.objFileStoreItems.a_GetStoreItemIDs(w.objCurrentStore.lngID).Length)
              End Sub)
