@@ -38,11 +38,13 @@ Public Class CRptFxLibrary
     Public Function WriteText(ByVal text As String, ByVal font As Font, ByVal brush As Brush, ByVal format As StringFormat, _
     ByVal x As Single, ByVal y As Single, ByVal width As Single, ByVal drawBorder As Boolean, ByVal e As PrintPageEventArgs) As Single
 
-        ' The box is exactly one line of this font tall. Text that wraps to a second line is
-        ' clipped, so longer text must be split into separate calls.
+        ' The box is exactly one line of this font tall. Text is not clipped to it: a second
+        ' line runs on below the box, over the next one, so longer text must be split into
+        ' separate calls.
         Dim textHeight As Single = font.GetHeight(e.Graphics)
         Dim stringRect As New RectangleF(x, y, width, textHeight)
 
+        format.FormatFlags = format.FormatFlags Or StringFormatFlags.NoClip
         e.Graphics.DrawString(text, font, brush, stringRect, format)
 
         If drawBorder Then
@@ -77,6 +79,7 @@ Public Class CRptFxLibrary
         ' The caller chooses the height, so the box can hold several lines of text.
         Dim stringRect As New RectangleF(x, y, width, height)
 
+        format.FormatFlags = format.FormatFlags Or StringFormatFlags.NoClip
         e.Graphics.DrawString(text, font, brush, stringRect, format)
 
         If drawBorder Then

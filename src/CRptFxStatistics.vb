@@ -92,8 +92,8 @@ Public Class CRptFxStatistics
         write.WriteText("Items Bought Most", font3, blackBrush, strFormat, lngCurX + column1X, secondLineY, colWidth, False, e)
         write.WriteText("Most Expensive Items", font3, blackBrush, strFormat, lngCurX + column2X, secondLineY, colWidth, False, e)
         secondLineY += write.WriteText("Items Most Money Spent On", font3, blackBrush, strFormat, lngCurX + column3X, secondLineY, colWidth, False, e)
-        ' Each list gets a fixed 400-unit box. Lines beyond that height are clipped, not
-        ' continued.
+        ' Each list gets a fixed 400-unit box. Lines beyond that height run on below it, not
+        ' clipped and not continued on another page.
         write.WriteTextBox(CStr(row("ItemsBoughtMost")), font5, blackBrush, strFormatNoWrap, lngCurX + column1X, secondLineY, colWidth, 400, False, e)
         write.WriteTextBox(CStr(row("MostExpensiveItems")), font5, blackBrush, strFormatNoWrap, lngCurX + column2X, secondLineY, colWidth, 400, False, e)
         secondLineY += write.WriteTextBox(CStr(row("ItemsMostMoneySpentOn")), font5, blackBrush, strFormatNoWrap, lngCurX + column3X, secondLineY, colWidth, 400, False, e)

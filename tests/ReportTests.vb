@@ -42,7 +42,7 @@ Public Class ReportTests
 
     ''' <summary>
     ''' Job 25, List > Print: the report printed on the default printer, the CUPS PDF queue, lands
-    ''' as a PDF file.
+    ''' as a PDF file that carries the list's text.
     ''' </summary>
     <Fact>
     Public Sub Print_WritesThePdfOfTheList()
@@ -56,13 +56,18 @@ Public Class ReportTests
         Dim printed As String = Nothing
         For i As Integer = 1 To 120
             If Directory.Exists(pdfFolder) Then
-                printed = Directory.GetFiles(pdfFolder, "*.pdf").FirstOrDefault(Function(f) File.GetLastWriteTime(f) >= started)
+                printed = Directory.GetFiles(pdfFolder, "*.pdf").FirstOrDefault(Function(f) File.GetLastWriteTime(f) >= started AndAlso File.ReadAllText(f).TrimEnd().EndsWith("%%EOF"))
                 If printed IsNot Nothing Then Exit For
             End If
             Threading.Thread.Sleep(500)
         Next
         Assert.NotNull(printed)
         Assert.Equal("%PDF", Text.Encoding.ASCII.GetString(File.ReadAllBytes(printed), 0, 4))
+        Dim pdftotext As Process = Process.Start(New ProcessStartInfo("pdftotext", """" & printed & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Dim printedText As String = pdftotext.StandardOutput.ReadToEnd()
+        Assert.Contains("Name: Weekly", printedText)
+        Assert.Contains("Item 1", printedText)
+        Assert.Contains(objList.decTotal.ToString("c"), printedText)
     End Sub
 
     ''' <summary>
