@@ -21,8 +21,9 @@ Public Class FrmAbout
         Try
             System.Diagnostics.Process.Start(e.Link.LinkData.ToString)
         Catch ex As System.ComponentModel.Win32Exception
-            ' Mono 6 on Linux cannot shell-open a link, so it goes to the desktop's opener.
-            System.Diagnostics.Process.Start("xdg-open", e.Link.LinkData.ToString)
+            ' Mono 6 on Linux cannot shell-open a link, so it goes to the desktop's opener, which
+            ' opens a bare "www." address only as a web address.
+            System.Diagnostics.Process.Start("xdg-open", "http://" & e.Link.LinkData.ToString)
         End Try
     End Sub
 

@@ -210,12 +210,12 @@ Public Class DialogTests
              End Sub)
     End Sub
 
-    ''' <summary>Job 31, Help > About: the link opens with Process.Start.</summary>
+    ''' <summary>Job 31, Help > About: the link reaches the browser, through xdg-open, as a web address.</summary>
     <Fact>
-    Public Sub About_LinkOpensThroughTheDesktopOpener()
-        Dim opener As String = RecordingCommand("xdg-open", "echo ""$1""")
-        Dim oldPath As String = Environment.GetEnvironmentVariable("PATH")
-        Environment.SetEnvironmentVariable("PATH", Path.GetDirectoryName(opener) & ":" & oldPath)
+    Public Sub About_LinkOpensTheWebSiteInTheBrowser()
+        Dim browser As String = RecordingCommand("browser", "echo ""$1""")
+        Dim oldBrowser As String = Environment.GetEnvironmentVariable("BROWSER")
+        Environment.SetEnvironmentVariable("BROWSER", browser)
         Try
             OnUi(Sub()
                      Dim frm As New FrmAbout
@@ -223,9 +223,9 @@ Public Class DialogTests
                      frm.Dispose()
                  End Sub)
         Finally
-            Environment.SetEnvironmentVariable("PATH", oldPath)
+            Environment.SetEnvironmentVariable("BROWSER", oldBrowser)
         End Try
-        Assert.Equal("www.devstudio.example", WaitForRecord(opener))
+        Assert.Equal("http://www.devstudio.example", WaitForRecord(browser))
     End Sub
 
 End Class
