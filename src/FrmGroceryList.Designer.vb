@@ -768,7 +768,7 @@ Partial Class FrmGroceryList
         '
         Me.lblStoreShowing.Location = New System.Drawing.Point(3, 465)
         Me.lblStoreShowing.Name = "lblStoreShowing"
-        Me.lblStoreShowing.Size = New System.Drawing.Size(293, 13)
+        Me.lblStoreShowing.Size = New System.Drawing.Size(293, 17)
         Me.lblStoreShowing.TabIndex = 5
         Me.lblStoreShowing.Text = "Showing 0 of 0 items"
         Me.lblStoreShowing.TextAlign = System.Drawing.ContentAlignment.TopCenter

@@ -190,7 +190,7 @@ Public Class MainWindowTests
              End Sub)
     End Sub
 
-    ''' <summary>Job 9, Store > Delete Item: the item is hidden, and " All" counts what is left.</summary>
+    ''' <summary>Job 9, Store > Delete Item: the item is hidden, and " All" counts what is left, in a label high enough to show it.</summary>
     <Fact>
     Public Sub StoreDeleteItem_HidesTheItem()
         OnUi(Sub()
@@ -202,6 +202,7 @@ Public Class MainWindowTests
                  Assert.Equal(New String() {"Keep"}, ShownItems(w.lvwStoreItems, 0))
                  CallPrivate(w, "txtSearchBox_KeyUp", w.txtSearchBox, New KeyEventArgs(Keys.K))
                  Assert.Equal("Showing 1 of 1 items", w.lblStoreShowing.Text)
+                 Assert.True(w.lblStoreShowing.Height >= w.lblStoreShowing.PreferredHeight, "the label is lower than its text")
                  Assert.Equal(New Long() {lngKeepID}, w.objFileStoreItems.a_GetStoreItemIDsShown(w.objCurrentStore.lngID))
                  Assert.Equal(2, w.objFileStoreItems.a_GetStoreItemIDs(w.objCurrentStore.lngID).Length)
              End Sub)
