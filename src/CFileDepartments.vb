@@ -67,8 +67,8 @@ Public Class CFileDepartments
             'Add department 
             objStreamWriter = New StreamWriter(c_strDataDirectory & c_strFileName, True)
             ' New departments always start shown. CStr(True) writes True, which CBool reads back
-            ' in GetDepartment.
-            objStreamWriter.WriteLine(CStr(lngNewDepartmentID) & c_strDelimiter & strName & c_strDelimiter & _
+            ' in GetDepartment. A comma in the name is dropped, since it separates the fields.
+            objStreamWriter.WriteLine(CStr(lngNewDepartmentID) & c_strDelimiter & strName.Replace(c_strDelimiter, String.Empty) & c_strDelimiter & _
             CStr(True) & c_strDelimiter & CStr(lngStoreID) & _
             c_strDelimiter & CStr(lngImportedDeptID))
 
@@ -110,7 +110,7 @@ Public Class CFileDepartments
 
             'Replace the department with the same data except the new name.
             objStreamWriter = New StreamWriter(c_strDataDirectory & c_strFileName, True)
-            objStreamWriter.WriteLine(CStr(lngDepartmentID) & c_strDelimiter & strName & c_strDelimiter & _
+            objStreamWriter.WriteLine(CStr(lngDepartmentID) & c_strDelimiter & strName.Replace(c_strDelimiter, String.Empty) & c_strDelimiter & _
             CStr(blnShow) & c_strDelimiter & _
             CStr(lngStoreID) & c_strDelimiter & _
             CStr(lngImportedDeptID))

@@ -2,7 +2,7 @@ Imports System.IO
 
 ''' <summary>
 ''' Keeps one row per list entry in ListItems.txt, with fields 1 to 5: entry number, list, item,
-''' price and quantity.
+''' price and quantity, the last two in the invariant culture.
 ''' </summary>
 Public Class CFileListItems
 #Region "Declarations"
@@ -48,7 +48,7 @@ Public Class CFileListItems
             ' Opening with append True creates the file when it does not exist yet.
             swWriter = New StreamWriter(c_strDataDirectory & c_strFileName, True)
             With swWriter
-                .WriteLine(lngNewID & c_strDelimiter & lngListID & c_strDelimiter & lngItemID & c_strDelimiter & decPrice & c_strDelimiter & dblQuantity)
+                .WriteLine(lngNewID & c_strDelimiter & lngListID & c_strDelimiter & lngItemID & c_strDelimiter & decPrice.ToString(CultureInfo.InvariantCulture) & c_strDelimiter & dblQuantity.ToString(CultureInfo.InvariantCulture))
             End With
             swWriter.Close()
 
@@ -96,7 +96,7 @@ Public Class CFileListItems
 #Region "Add edited item to list item file"
             swWriter = New StreamWriter(c_strDataDirectory & c_strFileName, True)
             With swWriter
-                .WriteLine(lngListItemID & c_strDelimiter & lngListID & c_strDelimiter & lngItemID & c_strDelimiter & decNewPrice & c_strDelimiter & dblNewQuantity)
+                .WriteLine(lngListItemID & c_strDelimiter & lngListID & c_strDelimiter & lngItemID & c_strDelimiter & decNewPrice.ToString(CultureInfo.InvariantCulture) & c_strDelimiter & dblNewQuantity.ToString(CultureInfo.InvariantCulture))
             End With
             swWriter.Close()
 #End Region
@@ -167,8 +167,8 @@ Public Class CFileListItems
                 If CLng(strFieldValue(strLine, 1)) = lngListItemID Then
                     lngListID = strFieldValue(strLine, 2)
                     lngItemID = strFieldValue(strLine, 3)
-                    decPrice = strFieldValue(strLine, 4)
-                    dblQuantity = strFieldValue(strLine, 5)
+                    decPrice = Decimal.Parse(strFieldValue(strLine, 4), CultureInfo.InvariantCulture)
+                    dblQuantity = Double.Parse(strFieldValue(strLine, 5), CultureInfo.InvariantCulture)
                     Exit While
                 End If
             End While

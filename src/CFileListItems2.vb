@@ -70,8 +70,9 @@ Public Class CFileListItems2
         ' The writer is left open because closing it would also close the shared stream. Flush
         ' pushes the buffered text into the stream before the next method seeks.
         Dim swAppendData As New StreamWriter(fs)
-        ' Field order must match the positions read back in GetItem and GetListItems.
-        swAppendData.WriteLine(lngID & "," & lngListID & "," & lngItemID & "," & decPrice & "," & dblQuantity)
+        ' Field order must match the positions read back in GetItem and GetListItems. Price and
+        ' quantity are written in the invariant culture, so a decimal comma never splits a field.
+        swAppendData.WriteLine(lngID & "," & lngListID & "," & lngItemID & "," & decPrice.ToString(CultureInfo.InvariantCulture) & "," & dblQuantity.ToString(CultureInfo.InvariantCulture))
         swAppendData.Flush()
 
         'Set the return value equal to the ID of the new entry
@@ -91,7 +92,7 @@ Public Class CFileListItems2
         fs.Seek(0, SeekOrigin.End)
 
         Dim swAppendData As New StreamWriter(fs)
-        swAppendData.WriteLine(lngListItemID & "," & lngListID & "," & lngItemID & "," & decNewPrice & "," & dblNewQuantity)
+        swAppendData.WriteLine(lngListItemID & "," & lngListID & "," & lngItemID & "," & decNewPrice.ToString(CultureInfo.InvariantCulture) & "," & dblNewQuantity.ToString(CultureInfo.InvariantCulture))
         swAppendData.Flush()
     End Sub
     ''' <summary>
@@ -115,7 +116,7 @@ Public Class CFileListItems2
         fs.Seek(0, SeekOrigin.End)
 
         Dim swAppendData As New StreamWriter(fs)
-        swAppendData.WriteLine(lngListItemID & "," & lngListID & "," & lngItemID & "," & decNewPrice & "," & dblNewQuantity)
+        swAppendData.WriteLine(lngListItemID & "," & lngListID & "," & lngItemID & "," & decNewPrice.ToString(CultureInfo.InvariantCulture) & "," & dblNewQuantity.ToString(CultureInfo.InvariantCulture))
         swAppendData.Flush()
     End Sub
 
@@ -184,8 +185,8 @@ Public Class CFileListItems2
                 'Set the out parameters
                 lngListID = CType(strFieldValue(strLine, 2), Long)
                 lngItemID = CType(strFieldValue(strLine, 3), Long)
-                decPrice = CType(strFieldValue(strLine, 4), Decimal)
-                dblQuantity = CType(strFieldValue(strLine, 5), Double)
+                decPrice = Decimal.Parse(strFieldValue(strLine, 4), CultureInfo.InvariantCulture)
+                dblQuantity = Double.Parse(strFieldValue(strLine, 5), CultureInfo.InvariantCulture)
                 Exit Sub 'Time to bust out. We're done here
             End If
             'otherwise, keep going
@@ -257,8 +258,8 @@ Public Class CFileListItems2
                 ' item's own ID goes to lngListItemID.
                 iitem.lngID = CType(strFieldValue(strLine, 3), Long)
                 iitem.lngListItemID = CType(strFieldValue(strLine, 1), Long)
-                iitem.decPrice = CType(strFieldValue(strLine, 4), Decimal)
-                iitem.dblQuantity = CType(strFieldValue(strLine, 5), Double)
+                iitem.decPrice = Decimal.Parse(strFieldValue(strLine, 4), CultureInfo.InvariantCulture)
+                iitem.dblQuantity = Double.Parse(strFieldValue(strLine, 5), CultureInfo.InvariantCulture)
                 icItems.Add(iitem)
             End If
         End While

@@ -49,9 +49,10 @@ Public Class CFileLists
 
             'Create the StreamWriter for the file, setting future writes to append
             swAddItem = New StreamWriter(c_strDataDirectory & c_strFileName, True) 'True here means subsequent writes will append to the file
-            ' Date and tax rate are written as text in the current culture. GetList parses them
-            ' back with CType, which also uses the current culture.
-            swAddItem.WriteLine(lngID & "," & strName & "," & datDate & "," & dblTaxRate & "," & lngStoreID)
+            ' The date is written as text in the current culture, which GetList's CType also uses.
+            ' The tax rate is written in the invariant culture, so its decimal point is never the
+            ' comma that separates the fields, and a comma in the name is dropped.
+            swAddItem.WriteLine(lngID & "," & Replace(strName, c_strDelimiter, String.Empty) & "," & datDate & "," & dblTaxRate.ToString(CultureInfo.InvariantCulture) & "," & lngStoreID)
             swAddItem.Close()
 
             'Set the return value equal to the ID of the new entry
@@ -85,7 +86,7 @@ Public Class CFileLists
 
             'Insert the new information into the Lists file
             swNewList = New StreamWriter(c_strDataDirectory & c_strFileName, True) 'True here means subsequent writes will append to the file
-            swNewList.WriteLine(lngListID & "," & strNewName & "," & datNewDate & "," & dblNewTaxRate & "," & lngStoreID)
+            swNewList.WriteLine(lngListID & "," & Replace(strNewName, c_strDelimiter, String.Empty) & "," & datNewDate & "," & dblNewTaxRate.ToString(CultureInfo.InvariantCulture) & "," & lngStoreID)
             swNewList.Close()
         Finally
             If swNewList IsNot Nothing Then swNewList.Close()
@@ -142,7 +143,7 @@ Public Class CFileLists
                 If CType(strFieldValue(strLine, 1), Long) = lngListID Then
                     strName = strFieldValue(strLine, 2) 'Set the out parameter
                     datDate = CType(strFieldValue(strLine, 3), Date) 'Set the out parameter
-                    dblTaxRate = CType(strFieldValue(strLine, 4), Double) 'Set the out parameter
+                    dblTaxRate = Double.Parse(strFieldValue(strLine, 4), CultureInfo.InvariantCulture) 'Set the out parameter
                     lngStoreID = CType(strFieldValue(strLine, 5), Long) 'Set the out parameter
                     Exit Sub 'Exit here because we're finished
                 End If

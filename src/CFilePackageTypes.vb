@@ -37,8 +37,8 @@ Public Class CFilePackageTypes
             lngID = lngHighestID + 1 'Set the value to be used any subsequent ID
             swFileOut = New StreamWriter(c_strDataDirectory & c_strFileName, True) 'Create the StreamWriter with append
             ' CType(-1, Boolean) is True and is written as True, so a new package type starts
-            ' shown.
-            swFileOut.WriteLine(lngID & c_strDelimiter & strName & c_strDelimiter & CType(-1, Boolean)) 'Add the new record
+            ' shown. A comma in the name is dropped, since it separates the fields.
+            swFileOut.WriteLine(lngID & c_strDelimiter & Replace(strName, c_strDelimiter, String.Empty) & c_strDelimiter & CType(-1, Boolean)) 'Add the new record
             swFileOut.Close()
             Add = lngID 'Set the return value equal to the ID of the new entry
         Finally
@@ -60,7 +60,7 @@ Public Class CFilePackageTypes
             GetPackageType(lngPackageTypeID, strOldName, blnShow)
             Delete(lngPackageTypeID)
             swFileOut = New StreamWriter(c_strDataDirectory & c_strFileName, True) 'Create the StreamWriter for append
-            swFileOut.WriteLine(lngPackageTypeID & c_strDelimiter & strName & c_strDelimiter & blnShow)
+            swFileOut.WriteLine(lngPackageTypeID & c_strDelimiter & Replace(strName, c_strDelimiter, String.Empty) & c_strDelimiter & blnShow)
             swFileOut.Close()
         Finally
             If swFileOut IsNot Nothing Then swFileOut.Close()

@@ -53,10 +53,11 @@ Public Class CFileStoreItems
             lngNewID = lngMaxID + 1
 
 #Region "Add new item to store item file"
-            ' Append mode creates the file if it is missing.
+            ' Append mode creates the file if it is missing. Commas are dropped from the name and
+            ' package type, and the price is written in the invariant culture, so no field splits.
             swWriter = New StreamWriter(c_strDataDirectory & c_strFileName, True)
             With swWriter
-                .WriteLine(lngNewID & c_strDelimiter & strName & c_strDelimiter & decPrice & c_strDelimiter & lngDeptID & c_strDelimiter & strPackagType & c_strDelimiter & blnSoldByWeight & c_strDelimiter & True & c_strDelimiter & lngStoreID & c_strDelimiter & lngImportedItemID)
+                .WriteLine(lngNewID & c_strDelimiter & Replace(strName, c_strDelimiter, String.Empty) & c_strDelimiter & decPrice.ToString(CultureInfo.InvariantCulture) & c_strDelimiter & lngDeptID & c_strDelimiter & Replace(strPackagType, c_strDelimiter, String.Empty) & c_strDelimiter & blnSoldByWeight & c_strDelimiter & True & c_strDelimiter & lngStoreID & c_strDelimiter & lngImportedItemID)
             End With
             swWriter.Close()
 
@@ -108,7 +109,7 @@ Public Class CFileStoreItems
 #Region "Add edited item to store item file"
             swWriter = New StreamWriter(c_strDataDirectory & c_strFileName, True)
             With swWriter
-                .WriteLine(lngStoreItemID & c_strDelimiter & strNewName & c_strDelimiter & decNewPrice & c_strDelimiter & lngNewDeptID & c_strDelimiter & strNewPackageType & c_strDelimiter & blnNewSoldByWeight & c_strDelimiter & blnShow & c_strDelimiter & lngStoreID & c_strDelimiter & lngImportedItemID)
+                .WriteLine(lngStoreItemID & c_strDelimiter & Replace(strNewName, c_strDelimiter, String.Empty) & c_strDelimiter & decNewPrice.ToString(CultureInfo.InvariantCulture) & c_strDelimiter & lngNewDeptID & c_strDelimiter & Replace(strNewPackageType, c_strDelimiter, String.Empty) & c_strDelimiter & blnNewSoldByWeight & c_strDelimiter & blnShow & c_strDelimiter & lngStoreID & c_strDelimiter & lngImportedItemID)
             End With
             swWriter.Close()
 #End Region
@@ -183,7 +184,7 @@ Public Class CFileStoreItems
                 strLine = srReader.ReadLine
                 If CLng(strFieldValue(strLine, 1)) = lngStoreItemID Then
                     strName = strFieldValue(strLine, 2)
-                    decPrice = strFieldValue(strLine, 3)
+                    decPrice = Decimal.Parse(strFieldValue(strLine, 3), CultureInfo.InvariantCulture)
                     lngDeptID = strFieldValue(strLine, 4)
                     strPackageType = strFieldValue(strLine, 5)
                     blnSoldByWeight = strFieldValue(strLine, 6)
@@ -378,7 +379,7 @@ Public Class CFileStoreItems
 #Region "Add edited item to store item file"
             swWriter = New StreamWriter(c_strDataDirectory & c_strFileName, True)
             With swWriter
-                .WriteLine(lngStoreItemID & c_strDelimiter & strName & c_strDelimiter & decPrice & c_strDelimiter & lngDeptID & c_strDelimiter & strPackageType & c_strDelimiter & blnSoldByWeight & c_strDelimiter & True & c_strDelimiter & lngStoreID & c_strDelimiter & lngImportedItemID)
+                .WriteLine(lngStoreItemID & c_strDelimiter & strName & c_strDelimiter & decPrice.ToString(CultureInfo.InvariantCulture) & c_strDelimiter & lngDeptID & c_strDelimiter & strPackageType & c_strDelimiter & blnSoldByWeight & c_strDelimiter & True & c_strDelimiter & lngStoreID & c_strDelimiter & lngImportedItemID)
             End With
             swWriter.Close()
 #End Region
@@ -418,7 +419,7 @@ Public Class CFileStoreItems
 #Region "Add edited item to store item file"
             swWriter = New StreamWriter(c_strDataDirectory & c_strFileName, True)
             With swWriter
-                .WriteLine(lngStoreItemID & c_strDelimiter & strName & c_strDelimiter & decPrice & c_strDelimiter & lngDeptID & c_strDelimiter & strPackageType & c_strDelimiter & blnSoldByWeight & c_strDelimiter & False & c_strDelimiter & lngStoreID & c_strDelimiter & lngImportedItemID)
+                .WriteLine(lngStoreItemID & c_strDelimiter & strName & c_strDelimiter & decPrice.ToString(CultureInfo.InvariantCulture) & c_strDelimiter & lngDeptID & c_strDelimiter & strPackageType & c_strDelimiter & blnSoldByWeight & c_strDelimiter & False & c_strDelimiter & lngStoreID & c_strDelimiter & lngImportedItemID)
             End With
             swWriter.Close()
 #End Region

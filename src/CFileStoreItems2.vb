@@ -43,8 +43,9 @@ Public Class CFileStoreItems2
 
     fs.Seek(0, IO.SeekOrigin.End)
     With New IO.StreamWriter(fs)
-      ' New items are always written shown.
-      .WriteLine(CStr(lngStoreItemID) & c_strDelimiter & strName & c_strDelimiter & decPrice & c_strDelimiter & lngDeptID & c_strDelimiter & strPackagType & c_strDelimiter & _
+      ' New items are always written shown. Commas are dropped from the name and package type,
+      ' and the price is written in the invariant culture, so no field splits.
+      .WriteLine(CStr(lngStoreItemID) & c_strDelimiter & Replace(strName, c_strDelimiter, String.Empty) & c_strDelimiter & decPrice.ToString(CultureInfo.InvariantCulture) & c_strDelimiter & lngDeptID & c_strDelimiter & Replace(strPackagType, c_strDelimiter, String.Empty) & c_strDelimiter & _
        blnSoldByWeight & c_strDelimiter & True & c_strDelimiter & lngStoreID & c_strDelimiter & lngImportedItemID)
       ' The writer is never closed, so without Flush the line would stay in its buffer.
       .Flush()
@@ -75,7 +76,7 @@ Public Class CFileStoreItems2
     'Add back
     fs.Seek(0, IO.SeekOrigin.End)
     With New IO.StreamWriter(fs)
-      .WriteLine(CStr(lngStoreItemID) & c_strDelimiter & strNewName & c_strDelimiter & decNewPrice & c_strDelimiter & lngNewDeptID & c_strDelimiter & strNewPackageType & c_strDelimiter & _
+      .WriteLine(CStr(lngStoreItemID) & c_strDelimiter & Replace(strNewName, c_strDelimiter, String.Empty) & c_strDelimiter & decNewPrice.ToString(CultureInfo.InvariantCulture) & c_strDelimiter & lngNewDeptID & c_strDelimiter & Replace(strNewPackageType, c_strDelimiter, String.Empty) & c_strDelimiter & _
        blnNewSoldByWeight & c_strDelimiter & blnShow & c_strDelimiter & lngStoreID & c_strDelimiter & lngImportedItemID)
       .Flush()
     End With
@@ -128,7 +129,7 @@ Public Class CFileStoreItems2
 
         If CType(strFieldValue(Line, 1), Long) = lngStoreItemID Then
           strName = strFieldValue(Line, 2)
-          decPrice = CType(strFieldValue(Line, 3), Decimal)
+          decPrice = Decimal.Parse(strFieldValue(Line, 3), CultureInfo.InvariantCulture)
           lngDeptID = CType(strFieldValue(Line, 4), Long)
           strPackageType = strFieldValue(Line, 5)
           blnSoldByWeight = CType(strFieldValue(Line, 6), Boolean)
@@ -186,7 +187,7 @@ Public Class CFileStoreItems2
         objNewItem = New CItem
         objNewItem.lngID = CType(strFieldValue(Line, 1), Long)
         objNewItem.strName = strFieldValue(Line, 2)
-        objNewItem.decPrice = CType(strFieldValue(Line, 3), Decimal)
+        objNewItem.decPrice = Decimal.Parse(strFieldValue(Line, 3), CultureInfo.InvariantCulture)
         ' Dept, shown and store are set from the filter, since the line matched them.
         objNewItem.lngDeptID = lngDeptID
         objNewItem.strPackageType = strFieldValue(Line, 5)
@@ -342,7 +343,7 @@ Public Class CFileStoreItems2
     'Add back
     fs.Seek(0, IO.SeekOrigin.End)
     With New IO.StreamWriter(fs)
-      .WriteLine(CStr(lngStoreItemID) & c_strDelimiter & strName & c_strDelimiter & decPrice & c_strDelimiter & lngDeptID & c_strDelimiter & strPackageType & c_strDelimiter & _
+      .WriteLine(CStr(lngStoreItemID) & c_strDelimiter & strName & c_strDelimiter & decPrice.ToString(CultureInfo.InvariantCulture) & c_strDelimiter & lngDeptID & c_strDelimiter & strPackageType & c_strDelimiter & _
        blnSoldByWeight & c_strDelimiter & True & c_strDelimiter & lngStoreID & c_strDelimiter & lngImportedItemID)
       .Flush()
     End With
@@ -366,7 +367,7 @@ Public Class CFileStoreItems2
     'Add back
     fs.Seek(0, IO.SeekOrigin.End)
     With New IO.StreamWriter(fs)
-      .WriteLine(CStr(lngStoreItemID) & c_strDelimiter & strName & c_strDelimiter & decPrice & c_strDelimiter & lngDeptID & c_strDelimiter & strPackageType & c_strDelimiter & _
+      .WriteLine(CStr(lngStoreItemID) & c_strDelimiter & strName & c_strDelimiter & decPrice.ToString(CultureInfo.InvariantCulture) & c_strDelimiter & lngDeptID & c_strDelimiter & strPackageType & c_strDelimiter & _
        blnSoldByWeight & c_strDelimiter & False & c_strDelimiter & lngStoreID & c_strDelimiter & lngImportedItemID)
       .Flush()
     End With

@@ -34,8 +34,9 @@ Public Class CFileStores
 
       'Now write the record
       sw = New System.IO.StreamWriter(c_strDataDirectory & c_strFileName, True)
-      ' New stores are written shown and without the imported-ID field.
-      sw.WriteLine(CStr(lngStoreID) & c_strDelimiter & strName & c_strDelimiter & True)
+      ' New stores are written shown and without the imported-ID field. A comma in the name is
+      ' dropped, since it separates the fields.
+      sw.WriteLine(CStr(lngStoreID) & c_strDelimiter & Replace(strName, c_strDelimiter, String.Empty) & c_strDelimiter & True)
       sw.Close()
       Return lngStoreID
     Finally
@@ -60,7 +61,7 @@ Public Class CFileStores
       'Now add back
       sw = New System.IO.StreamWriter(c_strDataDirectory & c_strFileName, True)
       ' Appending after Delete moves the record to the end of the file.
-      sw.WriteLine(CStr(lngID) & c_strDelimiter & strName & c_strDelimiter & blnShow & c_strDelimiter & lngImportedStoreID)
+      sw.WriteLine(CStr(lngID) & c_strDelimiter & Replace(strName, c_strDelimiter, String.Empty) & c_strDelimiter & blnShow & c_strDelimiter & lngImportedStoreID)
       sw.Close()
     Finally
       If Not sw Is Nothing Then sw.Close()
@@ -170,14 +171,15 @@ Public Class CFileStores
   Public Sub Show(ByVal lngId As Long)
     Dim strName As String = String.Empty
     Dim blnShow As Boolean
+    Dim lngImportedStoreID As Long
     Dim sw As System.IO.StreamWriter = Nothing
     Try
-      GetStore(lngId, strName, blnShow)
+      GetStore(lngId, strName, blnShow, lngImportedStoreID)
       Delete(lngId)
 
       'Add back
       sw = New System.IO.StreamWriter(c_strDataDirectory & c_strFileName, True)
-      sw.WriteLine(CStr(lngId) & c_strDelimiter & strName & c_strDelimiter & True)
+      sw.WriteLine(CStr(lngId) & c_strDelimiter & strName & c_strDelimiter & True & c_strDelimiter & lngImportedStoreID)
       sw.Close()
     Finally
       If Not sw Is Nothing Then sw.Close()
@@ -189,14 +191,15 @@ Public Class CFileStores
   Public Sub Hide(ByVal lngId As Long)
     Dim strName As String = String.Empty
     Dim blnShow As Boolean
+    Dim lngImportedStoreID As Long
     Dim sw As System.IO.StreamWriter = Nothing
     Try
-      GetStore(lngId, strName, blnShow)
+      GetStore(lngId, strName, blnShow, lngImportedStoreID)
       Delete(lngId)
 
       'Add back
       sw = New System.IO.StreamWriter(c_strDataDirectory & c_strFileName, True)
-      sw.WriteLine(CStr(lngId) & c_strDelimiter & strName & c_strDelimiter & False)
+      sw.WriteLine(CStr(lngId) & c_strDelimiter & strName & c_strDelimiter & False & c_strDelimiter & lngImportedStoreID)
       sw.Close()
     Finally
       If Not sw Is Nothing Then sw.Close()

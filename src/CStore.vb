@@ -457,7 +457,7 @@ Public Class CStore
             ' First, write the store information to the file.
             objTextFile.WriteLine("[BEGIN_STORE]")
             objTextFile.WriteLine(lngStoreID & "," & _
-                                    Me.strName)
+                                    Replace(Me.strName, ",", String.Empty))
             objTextFile.WriteLine("[END_STORE]")
 
             '*********
@@ -490,13 +490,14 @@ Public Class CStore
             objItems = objGetAllItems()
 
             ' An item line has eight fields, for example 40,Milk,2.49,5,Gallon,False,True,12. The
-            ' booleans are written as True or False, which CBool reads back.
+            ' booleans are written as True or False, which CBool reads back, and the price in the
+            ' invariant culture, which Update and Import read back.
             For Each objItem In objItems
                 ' Start a new line in the file for this list data.
                 ' Send the item data
                 objTextFile.WriteLine(objItem.lngID & _
                         "," & objItem.strName & _
-                        "," & objItem.decPrice & _
+                        "," & objItem.decPrice.ToString(CultureInfo.InvariantCulture) & _
                         "," & objItem.lngDeptID & _
                         "," & objItem.strPackageType & _
                         "," & objItem.blnSoldByWeight & _
@@ -665,7 +666,7 @@ Public Class CStore
                     ' item data.
                     objImportedItem.lngID = CLng(strFieldValue(strLine, 1))
                     objImportedItem.strName = strFieldValue(strLine, 2)
-                    objImportedItem.decPrice = CDec(strFieldValue(strLine, 3))
+                    objImportedItem.decPrice = Decimal.Parse(strFieldValue(strLine, 3), CultureInfo.InvariantCulture)
                     objImportedItem.lngDeptID = CLng(strFieldValue(strLine, 4))
                     objImportedItem.strPackageType = strFieldValue(strLine, 5)
                     objImportedItem.blnSoldByWeight = CBool(strFieldValue(strLine, 6))
@@ -810,7 +811,7 @@ Public Class CStore
                     ' item data.
                     objImportedItem.lngID = CLng(strFieldValue(strLine, 1))
                     objImportedItem.strName = strFieldValue(strLine, 2)
-                    objImportedItem.decPrice = CDec(strFieldValue(strLine, 3))
+                    objImportedItem.decPrice = Decimal.Parse(strFieldValue(strLine, 3), CultureInfo.InvariantCulture)
                     ' Keys go in as Long and are looked up with CLng, because a boxed Integer key
                     ' would not match a boxed Long one. A department ID missing from the table
                     ' gives Nothing, which CLng turns into 0.

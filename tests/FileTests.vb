@@ -25,6 +25,13 @@ Public Class FileTests
         objFileStores.GetStore(lngID, strName, blnShow, lngImportedStoreID)
         Assert.Equal("Corner Market", strName)
         Assert.Equal(12, lngImportedStoreID)
+        ' Hiding and showing a store keeps the store ID it was imported from.
+        objFileStores.Hide(lngID)
+        objFileStores.GetStore(lngID, strName, blnShow, lngImportedStoreID)
+        Assert.Equal(New Object() {False, 12L}, New Object() {blnShow, lngImportedStoreID})
+        objFileStores.Show(lngID)
+        objFileStores.GetStore(lngID, strName, blnShow, lngImportedStoreID)
+        Assert.Equal(New Object() {True, 12L}, New Object() {blnShow, lngImportedStoreID})
 
         Dim objOptions As New COptions
         objOptions.SaveOption("TaxRate", "0.0825")
@@ -62,6 +69,61 @@ Public Class FileTests
         Assert.Equal(New Long() {lngFirst, lngSecond}, objFileListItems.a_GetListItemIDs(1))
         objFileListItems.Delete(lngSecond)
         Assert.Equal(lngSecond, objFileListItems.Add(1, 12, 1D, 1))
+    End Sub
+
+    ''' <summary>
+    ''' Every line keeps its fields where a name holds a comma, which is dropped, and where the
+    ''' culture writes a decimal comma, as de-DE does: numbers are written and read back in the
+    ''' invariant culture.
+    ''' </summary>
+    <Fact>
+    Public Sub Lines_KeepTheirFields_WithCommasInNamesAndADecimalCommaCulture()
+        InCulture("de-DE",
+            Sub()
+                Dim objFileStores As New CFileStores
+                Dim lngStoreID As Long = objFileStores.Add("Corner, Market")
+                Dim strName As String = String.Empty
+                Dim blnShow As Boolean
+                objFileStores.GetStore(lngStoreID, strName, blnShow)
+                Assert.Equal(New Object() {"Corner Market", True}, New Object() {strName, blnShow})
+
+                Dim objFileDepartments As New CFileDepartments
+                Dim lngDeptID As Long = objFileDepartments.Add(lngStoreID, "Dairy, Eggs")
+                Assert.Equal(New Long() {lngDeptID}, objFileDepartments.a_GetDepartmentIDsShown(lngStoreID))
+                objFileDepartments.Update(lngDeptID, "Milk, Cheese")
+                Dim lngDeptStoreID, lngImportedDeptID As Long
+                objFileDepartments.GetDepartment(lngDeptID, strName, blnShow, lngDeptStoreID, lngImportedDeptID)
+                Assert.Equal(New Object() {"Milk Cheese", True, lngStoreID}, New Object() {strName, blnShow, lngDeptStoreID})
+
+                Dim objFileLists As New CFileLists
+                Dim lngListID As Long = objFileLists.Add("Weekly, big", #3/2/2026#, 0.0825, lngStoreID)
+                objFileLists.Update(lngListID, "Party, small", #3/3/2026#, 0.065)
+                Dim datDate As Date
+                Dim dblTaxRate As Double
+                Dim lngListStoreID As Long
+                objFileLists.GetList(lngListID, strName, datDate, dblTaxRate, lngListStoreID)
+                Assert.Equal(New Object() {"Party small", #3/3/2026#, 0.065, lngStoreID}, New Object() {strName, datDate, dblTaxRate, lngListStoreID})
+
+                Dim lngItemID As Long = objFileStoreItems.Add("Milk, whole", 2.49D, lngDeptID, "Gallon, glass", False, lngStoreID, 0)
+                Dim objItem As CItem = objFileStoreItems.GetStoreDeptItemsShown(lngStoreID, lngDeptID).Item(0)
+                Assert.Equal(New Object() {lngItemID, "Milk whole", 2.49D, "Gallon glass"}, New Object() {objItem.lngID, objItem.strName, objItem.decPrice, objItem.strPackageType})
+                objFileStoreItems.Update(lngItemID, "Milk, skim", 2.29D, lngDeptID, "Gallon", True)
+                Dim decPrice As Decimal
+                Dim strPackageType As String = String.Empty
+                Dim blnSoldByWeight As Boolean
+                Dim lngItemStoreID As Long
+                objFileStoreItems.GetItem(lngItemID, strName, decPrice, lngDeptID, strPackageType, blnSoldByWeight, blnShow, lngItemStoreID)
+                Assert.Equal(New Object() {"Milk skim", 2.29D, True, True, lngStoreID}, New Object() {strName, decPrice, blnSoldByWeight, blnShow, lngItemStoreID})
+
+                objFileListItems.Add(lngListID, lngItemID, 2.29D, 1.5)
+                objItem = objFileListItems.GetListItems(lngListID).Item(0)
+                Assert.Equal(New Object() {lngItemID, 2.29D, 1.5}, New Object() {objItem.lngID, objItem.decPrice, objItem.dblQuantity})
+
+                Dim objFilePackageTypes As New CFilePackageTypes
+                Dim lngPackageTypeID As Long = objFilePackageTypes.Add("Box, 6")
+                objFilePackageTypes.GetPackageType(lngPackageTypeID, strName, blnShow)
+                Assert.Equal(New Object() {"Box 6", True}, New Object() {strName, blnShow})
+            End Sub)
     End Sub
 
 End Class

@@ -126,7 +126,7 @@ Public Class MainWindowTests
              End Sub)
     End Sub
 
-    ''' <summary>Job 6, the store name box: commas are dropped; leaving the box saves the name.</summary>
+    ''' <summary>Job 6, the store name box: commas are dropped, typed or pasted; leaving the box saves the name.</summary>
     <Fact>
     Public Sub StoreName_DropsCommasAndSavesOnLeave()
         OnUi(Sub()
@@ -134,7 +134,7 @@ Public Class MainWindowTests
                  Dim comma As New KeyPressEventArgs(","c)
                  CallPrivate(w, "txtStoreName_KeyPress", w.txtStoreName, comma)
                  Assert.True(comma.Handled)
-                 w.txtStoreName.Text = "Corner Market"
+                 w.txtStoreName.Text = "Corner, Market"
                  CallPrivate(w, "txtStoreName_Leave", w.txtStoreName, EventArgs.Empty)
                  Dim objStore As New CStore(w.objFileStoreItems)
                  objStore.Load(w.objCurrentStore.lngID)

@@ -30,7 +30,8 @@ Public Class StoreTransferTests
     <Fact>
     Public Sub ExportThenImport_CopiesTheStore_ThenUpdateMatchesByImportedIDs()
         Dim lngDairyID As Long
-        Dim objSource As CStore = NewStore("Corner Market", lngDairyID)
+        ' The name as typed, with a comma pasted in: the file's store line drops it.
+        Dim objSource As CStore = NewStore("Corner, Market", lngDairyID)
         Dim lngBakeryID As Long = objSource.AddDepartment("Bakery", 0)
         Dim lngMilkID As Long = objSource.AddItem("Milk", 2.49D, lngDairyID, "Gallon", False)
         objSource.AddItem("Rolls", 3D, lngBakeryID, "Bag", False)

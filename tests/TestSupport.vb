@@ -117,6 +117,20 @@ Public Module TestSupport
         Return File.ReadAllText(command & ".out").Trim()
     End Function
 
+    ''' <summary>
+    ''' Runs the action with this thread's culture set to the named one, a decimal-comma culture
+    ''' such as de-DE, and sets the old culture back after.
+    ''' </summary>
+    Public Sub InCulture(ByVal name As String, ByVal action As Action)
+        Dim previous As Globalization.CultureInfo = Thread.CurrentThread.CurrentCulture
+        Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo(name)
+        Try
+            action()
+        Finally
+            Thread.CurrentThread.CurrentCulture = previous
+        End Try
+    End Sub
+
     Public ReadOnly Property DataDirectory As String
         Get
             Return Path.Combine(Application.StartupPath, "Data")
