@@ -95,11 +95,11 @@ Public Class CStore
     End Sub
 
     ''' <summary>
-    ''' Returns only shown departments, sorted by name. A store with no departments gives an empty
-    ''' collection. strName is filled by reference on each pass and added before the next read
-    ''' overwrites it.
+    ''' Returns only shown departments, or hidden ones too with blnWithHidden, sorted by name. A
+    ''' store with no departments gives an empty collection. strName is filled by reference on each
+    ''' pass and added before the next read overwrites it.
     ''' </summary>
-    Public Function objGetDeparments() As CDepartmentCollection
+    Public Function objGetDeparments(Optional ByVal blnWithHidden As Boolean = False) As CDepartmentCollection
         Dim blnShow As Boolean
 
         Dim lngDeptID As Long
@@ -112,7 +112,7 @@ Public Class CStore
         Dim intDepartmentIndex As Integer
         Dim strName As String = String.Empty
 
-        alngDeptIDs = objFileDepartments.a_GetDepartmentIDsShown(Me.lngID)
+        alngDeptIDs = If(blnWithHidden, objFileDepartments.a_GetDepartmentIDs(Me.lngID), objFileDepartments.a_GetDepartmentIDsShown(Me.lngID))
         If alngDeptIDs Is Nothing = False Then
             For intDepartmentIndex = 0 To alngDeptIDs.Length - 1
                 lngDeptID = alngDeptIDs(intDepartmentIndex)
@@ -177,10 +177,11 @@ Public Class CStore
     End Function
 
     ''' <summary>
-    ''' Every shown item of the store in file order, with its department name looked up per item
-    ''' whether or not that department is shown. Export writes its items section from this.
+    ''' Every shown item of the store, or hidden ones too with blnWithHidden, in file order, with
+    ''' its department name looked up per item whether or not that department is shown. Export
+    ''' writes its items section from this.
     ''' </summary>
-    Public Function objGetAllItems() As CItemCollection
+    Public Function objGetAllItems(Optional ByVal blnWithHidden As Boolean = False) As CItemCollection
         Dim lngItemID As Long
         Dim intItemIndex As Integer
 
@@ -204,7 +205,7 @@ Public Class CStore
         strDeptName = String.Empty
         strName = String.Empty
         strPackageType = String.Empty
-        alngItemIDs = objFileStoreItems.a_GetStoreItemIDsShown(Me.lngID)
+        alngItemIDs = If(blnWithHidden, objFileStoreItems.a_GetStoreItemIDs(Me.lngID), objFileStoreItems.a_GetStoreItemIDsShown(Me.lngID))
         If alngItemIDs Is Nothing = False Then
             For intItemIndex = 0 To alngItemIDs.Length - 1
                 lngItemID = alngItemIDs(intItemIndex)
@@ -609,10 +610,11 @@ Public Class CStore
             obSelectedStore.Load(lngStoreId)
             obSelectedStore.strName = strStoreName
             obSelectedStore.Save()
-            ' Both collections are read once, before the file. New departments are appended so
-            ' that items later in the file can map to them.
-            objDepartments = obSelectedStore.objGetDeparments
-            objItems = obSelectedStore.objGetAllItems
+            ' Both collections are read once, before the file, hidden rows included so that a
+            ' department or item hidden here is matched rather than added again. New departments
+            ' are appended so that items later in the file can map to them.
+            objDepartments = obSelectedStore.objGetDeparments(True)
+            objItems = obSelectedStore.objGetAllItems(True)
 
             While objTextFile.Peek <> -1
                 strLine = objTextFile.ReadLine

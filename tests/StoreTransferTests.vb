@@ -70,6 +70,19 @@ Public Class StoreTransferTests
         Assert.Equal(copied("Milk").lngID, updated("Whole Milk").lngID)
         Assert.Equal(2.99D, updated("Whole Milk").decPrice)
         Assert.Equal("Dairy & Eggs", updated("Eggs").strDeptName)
+
+        ' Rows hidden in the copy are found again, not added anew; a decimal-comma culture neither
+        ' splits nor misreads the exported price.
+        objCopy.HideDepartment(objCopy.objGetDeparments().Cast(Of CDepartment).First(Function(d) d.strName = "Bakery").lngID)
+        objCopy.HideItem(updated("Eggs").lngID)
+        InCulture("de-DE", Sub()
+                               objSource.UpdateItem(lngMilkID, "Whole Milk", 3.49D, lngDairyID, "Gallon", False)
+                               objSource.Export(objSource.lngID, strFile)
+                               ImportOrUpdate(strFile)
+                           End Sub)
+        Assert.Equal(New String() {"Dairy & Eggs"}, objCopy.objGetDeparments().Cast(Of CDepartment).Select(Function(d) d.strName).ToArray())
+        Assert.Equal(New String() {"Whole Milk"}, ItemsByName(objCopy).Keys.ToArray())
+        Assert.Equal(3.49D, ItemsByName(objCopy)("Whole Milk").decPrice)
     End Sub
 
 End Class
