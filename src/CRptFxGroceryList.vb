@@ -196,10 +196,12 @@ Public Class CRptFxGroceryList
                 ' bounds.
                 e.Graphics.DrawString("Fold Here", font3, blackBrush, lngCurX + reportWidth + 10, CInt(e.PageBounds.Height / 2), strFormatVertical)
             End If
+            ' The report header goes on the first page only; Init sets this back for a new run.
+            displayReportHeader = False
         End If
 
-        ' begin printing the body of the report
-        If Me.displayDetails Then
+        ' begin printing the body of the report; a list with no items goes straight to the footer
+        If Me.displayDetails AndAlso Me.items.Count > 0 Then
             ' loop until we reach the bottom margin
             displayingDetails = True
             Do While displayingDetails

@@ -29,7 +29,7 @@ Public Class ReportTests
     ''' </summary>
     <Fact>
     Public Sub PrintPreview_PagesFollowListLengthAndLargePrint()
-        Dim objList As CList = ListOf(90)
+        Dim objList As CList = ListOf(140)
         OnUi(Sub()
                  Dim intNormal As Integer = PreviewPages(New CRptFxGroceryList(objList, False).pDoc)
                  Dim intLarge As Integer = PreviewPages(New CRptFxGroceryList(objList, True).pDoc)
@@ -38,6 +38,9 @@ Public Class ReportTests
              End Sub)
         Dim objShort As CList = ListOf(3)
         OnUi(Sub() Assert.Equal(1, PreviewPages(New CRptFxGroceryList(objShort, False).pDoc)))
+        ' A list with no items still previews, its header and totals on one page.
+        Dim objEmpty As CList = ListOf(0)
+        OnUi(Sub() Assert.Equal(1, PreviewPages(New CRptFxGroceryList(objEmpty, False).pDoc)))
     End Sub
 
     ''' <summary>
