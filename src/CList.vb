@@ -182,7 +182,7 @@ Public Class CList
 
   ''' <summary>
   ''' Creates the record from an empty name, the default Date and a zero rate, then copies those
-  ''' locals into this object.
+  ''' locals and the store ID into this object.
   ''' </summary>
   Public Function lngCreateNew(ByVal lngStoreID As Long) As Long
     Dim strName As String
@@ -194,6 +194,7 @@ Public Class CList
     lngListID = objFileLists.Add(strName, datDate, dblTaxRate, lngStoreID)
     objFileLists = Nothing
     m_lngID = lngListID
+    m_lngStoreID = lngStoreID
     Me.strName = strName
     Me.datDate = datDate
     Me.dblTaxRate = dblTaxRate
@@ -395,7 +396,7 @@ Public Class CList
           ' This reads the department ID again into lngItemDeptID, overwriting the value just
           ' compared.
           objFileStoreItems.GetItem(lngItemID, strItemName, _
-                                    decStorePrice, lngItemDeptID, strDeptIgnoreName, _
+                                    decStorePrice, lngItemDeptID, strPackageType, _
                                     blnSoldByWeight, blnShow, lngStoreID)
           objFileDepartments.GetDepartment(lngItemDeptID, strDeptName, _
                                            blnDefault, lngSortOrder, lngDeptStoreID)
