@@ -1083,9 +1083,6 @@ Public Class FrmGroceryList
                     ListItemsAddItemSorted(lngItemID, lngListItemID, strDeptName, strNewItemName, 1, decNewItemPrice, strNewPackageType)
                     ListItemsSelectItem(lngListItemID)
                     UpdateListTotals()
-                    ' Saved after the view is updated and the row selected, since those selection
-                    ' changes record not-undoable entries.
-                    objUndo.SaveAddItemToList(lngListItemID)
 
                 End If
 
@@ -1093,6 +1090,9 @@ Public Class FrmGroceryList
                 ' Runs after either branch, so the full department shows again after an add or a
                 ' duplicate.
                 btnClearSearch_Click(sender, e)
+                ' Saved after the view is updated, the row selected and the store items refilled,
+                ' since those selection changes record not-undoable entries.
+                If lngListItemID > 0 Then objUndo.SaveAddItemToList(lngListItemID)
 
 
             End If
