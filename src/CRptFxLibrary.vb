@@ -19,7 +19,9 @@ Public Class CRptFxLibrary
         Dim rect As New RectangleF(x, y, 3, 3)
         Dim printRects(1) As RectangleF
         printRects(0) = rect
-        e.Graphics.DrawRectangles(New Pen(Color.Black, 2), printRects)
+        Using penBullet As New Pen(Color.Black, 2)
+            e.Graphics.DrawRectangles(penBullet, printRects)
+        End Using
     End Sub
 
     ''' <summary>
@@ -50,7 +52,9 @@ Public Class CRptFxLibrary
         If drawBorder Then
             Dim BorderRect(1) As RectangleF
             BorderRect(0) = stringRect
-            e.Graphics.DrawRectangles(New Pen(Color.Black), BorderRect)
+            Using penBorder As New Pen(Color.Black)
+                e.Graphics.DrawRectangles(penBorder, BorderRect)
+            End Using
         End If
 
         ' The return value is one line height whatever the text, so callers can advance Y by it
@@ -85,7 +89,9 @@ Public Class CRptFxLibrary
         If drawBorder Then
             Dim BorderRect(1) As RectangleF
             BorderRect(0) = stringRect
-            e.Graphics.DrawRectangles(New Pen(Color.Black), BorderRect)
+            Using penBorder As New Pen(Color.Black)
+                e.Graphics.DrawRectangles(penBorder, BorderRect)
+            End Using
         End If
 
         ' Returns the requested height rather than the height the text actually used.

@@ -11,7 +11,7 @@ Public Class CTestCList
 
     ''' <summary>
     ''' Adds three lists and three list items, reads one item back, updates it and reads it again.
-    ''' Any exception is caught and dropped, so a failing step ends the test without any sign.
+    ''' Any exception is thrown on to the caller, so a failing step shows in the debugger.
     ''' </summary>
     Public Sub TestListFiles()
 
@@ -54,7 +54,7 @@ Public Class CTestCList
             objFileListItems.Update(lngListItemID, 14.99D, 30)
             objFileListItems.GetItem(lngListItemID, lngListID, lngItemID, decPrice, dblQty)
 
-            alngListItemIDs = objFileListItems.a_GetListItemIDs(lngListItemID)
+            alngListItemIDs = objFileListItems.a_GetListItemIDs(lngListID)
             For intListItemIndex = 0 To alngListItemIDs.Length - 1
                 ' Each ID is prefixed with a comma, so IDs 4, 5 and 6 give ",4,5,6".
                 strWork &= "," & CStr(alngListItemIDs(intListItemIndex))
@@ -63,7 +63,7 @@ Public Class CTestCList
             objFileListItems.Close()
             objFileLists = Nothing
         Catch e As Exception
-
+            Throw
         End Try
 
     End Sub

@@ -590,7 +590,6 @@ Public Class FrmGroceryList
             strPackageType = objFrmAddEditStoreItem.txtUnit.Text
             blnSoldByWeight = objFrmAddEditStoreItem.chkSoldByWeight.Checked
             lngStoreItemID = objFrmAddEditStoreItem.lngAddStoreItem()
-            objFrmAddEditStoreItem.Dispose()
             ' The total counts every department, so it grows even when the new item's department
             ' is not shown.
             lngStoreItemsCount = lngStoreItemsCount + 1
@@ -606,6 +605,7 @@ Public Class FrmGroceryList
             objUndo.SaveStoreItemAdd(lngStoreItemID, lngDeptID)
 
         End If
+        objFrmAddEditStoreItem.Dispose()
     End Sub
     Private Sub btnDeleteItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         HandleStoreItemDelete()
@@ -1844,7 +1844,7 @@ Public Class FrmGroceryList
 
         'remove excluded chars
         strFileName = strFileName.Replace("/", String.Empty)
-        strFileName = strFileName.Replace("/", String.Empty)
+        strFileName = strFileName.Replace("\", String.Empty)
         strFileName = strFileName.Replace("?", String.Empty)
         strFileName = strFileName.Replace(":", String.Empty)
         strFileName = strFileName.Replace("<", String.Empty)
@@ -2053,9 +2053,8 @@ Public Class FrmGroceryList
             objPrntDlg.Document = objRpt.pDoc
             objPrntDlg.ShowDialog()
             objPrntDlg.Dispose()
-        Else
-            objFrmDateSelection.Dispose()
         End If
+        objFrmDateSelection.Dispose()
 
         objUndo.SaveNotUndoable()
 
