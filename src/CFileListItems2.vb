@@ -128,7 +128,6 @@ Public Class CFileListItems2
         Dim strData As String = String.Empty
         Dim strLine As String = String.Empty
         Dim sbNewData As New StringBuilder
-        sbNewData.Append("")
 
         'Seek to the beginning of the file
         fs.Seek(0, SeekOrigin.Begin)

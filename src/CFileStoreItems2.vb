@@ -83,10 +83,8 @@ Public Class CFileStoreItems2
   End Sub
 
   Public Sub Delete(ByVal lngStoreItemID As Long)
-    Dim strItem As String = String.Empty
     Dim Line As String = String.Empty
     Dim objNewList As New System.Text.StringBuilder
-    objNewList.Append(String.Empty)
 
     'Create list excluding deleted item
     fs.Seek(0, IO.SeekOrigin.Begin)

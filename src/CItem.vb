@@ -7,7 +7,6 @@ Public Class CItem
   Private m_lngID As Long
   Private m_lngListItemID As Long
   Private m_strName As String
-  Private m_decExtendedPrice As Decimal
   Private m_decPrice As Decimal
   Private m_dblQuantity As Double
   Private m_lngDeptID As Long
@@ -61,7 +60,7 @@ Public Class CItem
   ''' </summary>
   Public ReadOnly Property decExtendedPrice() As Decimal
     Get
-      Return CType(CType(m_decPrice, Double) * m_dblQuantity, Decimal)
+      Return CType(m_decPrice * m_dblQuantity, Decimal)
     End Get
   End Property
 

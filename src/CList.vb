@@ -67,7 +67,6 @@ Public Class CList
   ''' </summary>
   Public ReadOnly Property lngItemCount() As Long
     Get
-      Dim lngReturnItemCount As Long
       Dim lngCount As Long
       Dim lngListItemIDs() As Long
       Dim inti As Integer
@@ -79,8 +78,7 @@ Public Class CList
           lngCount += Me.GetItemItemCount(lngListItemIDs(inti))
         Next
       End If
-      lngReturnItemCount = lngCount
-      Return lngReturnItemCount
+      Return lngCount
     End Get
   End Property
 
@@ -91,7 +89,6 @@ Public Class CList
   Public ReadOnly Property decSubTotal() As Decimal
     Get
       Dim decSum As Decimal
-      Dim decReturnValue As Decimal
       Dim lngListItemIDs() As Long
       Dim inti As Integer
 
@@ -102,8 +99,7 @@ Public Class CList
           decSum += Me.decItemExtendedPrice(lngListItemIDs(inti))
         Next
       End If
-      decReturnValue = Math.Round(decSum, 2)
-      Return decReturnValue
+      Return Math.Round(decSum, 2)
     End Get
   End Property
 
@@ -229,13 +225,10 @@ Public Class CList
   Public Function AddItem(ByVal lngItemID As Long, _
                           ByVal decPrice As Decimal, _
                           ByVal dblQuantity As Double) As Long
-    Dim lngListItemID As Long
-
-    lngListItemID = objFileListItems.Add(Me.lngID, _
-                                         lngItemID, _
-                                         decPrice, _
-                                         dblQuantity)
-    Return lngListItemID
+    Return objFileListItems.Add(Me.lngID, _
+                                lngItemID, _
+                                decPrice, _
+                                dblQuantity)
   End Function
 
   Public Sub UpdateItem(ByVal lngListItemID As Long, _
@@ -314,9 +307,7 @@ Public Class CList
   End Function
 
   Private Function a_GetListItemIDs() As Long()
-    Dim lngListItemIDs() As Long
-    lngListItemIDs = objFileListItems.a_GetListItemIDs(lngID)
-    Return lngListItemIDs
+    Return objFileListItems.a_GetListItemIDs(lngID)
   End Function
 
   Public Sub DeleteItem(ByVal lngListItemID As Long)
@@ -378,7 +369,6 @@ Public Class CList
     Dim blnSoldByWeight, blnShow, blnDefault As Boolean
     Dim lngSortOrder, lngStoreID, lngDeptStoreID As Long
     Dim strItemName As String = String.Empty
-    Dim strDeptIgnoreName As String = String.Empty
     Dim strDeptName, strPackageType As String
     strDeptName = String.Empty
     strPackageType = String.Empty
@@ -510,11 +500,7 @@ Public Class CList
       Next
     End If
 
-    If blnFound Then
-      Return True
-    Else
-      Return False
-    End If
+    Return blnFound
   End Function
 
   ''' <summary>

@@ -74,12 +74,10 @@ Public Class CRptFxGroceryList
 
         Dim lngCurY As Single = 0
         Dim lngExtraSpace As Single = 0
-        Dim lngColumnOffset As Integer
         Dim lngCurX As Single = e.MarginBounds.Left
         Dim topMargin As Single = e.MarginBounds.Top
 
         ' standard margins
-        lngColumnOffset = 0
         ' Column positions are offsets from the left margin. Each width is the gap to the next
         ' column. For example, standard item width is 200 - 16 = 184, qty 26, unit 84 and price
         ' 350 - 310 = 40. Large text gives 284, 40, 130 and 60.

@@ -91,10 +91,6 @@ Public Class FrmGroceryList
     Public Sub LoadExistingStore(ByVal lngStoreID As Long)
 
         Dim objOptions As New COptions
-        Dim objListViewItem As New ListViewItem
-
-
-        Dim objStore As New CStore(objFileStoreItems)
 
         Dim lngDeptID As Long
 
@@ -211,7 +207,6 @@ Public Class FrmGroceryList
         Dim lngDept, lngOldDept As Long
         Dim lngListItemID As Long
         Dim lngItemID As Long
-        Dim lngRow As Long
         Dim strItem, strPackageType As String
         Dim strOldItemName As String = String.Empty
         Dim strOldPackageType As String = String.Empty
@@ -622,7 +617,7 @@ Public Class FrmGroceryList
 
         Dim objLVItem As ListViewItem
 
-        Dim lngDeptID, lngItemID As Long
+        Dim lngItemID As Long
 
         If lvwStoreItems.SelectedItems.Count > 0 Then
             objLVItem = lvwStoreItems.SelectedItems(0)
@@ -1034,13 +1029,10 @@ Public Class FrmGroceryList
 
 
         Dim blnSoldByWeight As Boolean
-        Dim decItemPrice As Decimal
-        Dim lngDeptID As Long
         Dim lngItemID As Long
         Dim lngListItemID As Long
         Dim objStore As New CStore(objFileStoreItems)
         Dim strDeptName As String
-        Dim strItemName, strPackageType As String
 
 
         Dim strNewItemName As String = String.Empty
@@ -1113,14 +1105,11 @@ Public Class FrmGroceryList
     ''' </summary>
     Private Sub HandleListDeleteItem()
 
-        Dim intPos As Integer
-        Dim lngDeptID As Long
         Dim lngListItemID As Long
         Dim dblQuantity As Double
         Dim decPrice As Decimal
         Dim lngStoreItemID As Long
 
-        Dim objItem As CItem
         Dim objList As New CList(objFileListItems, objFileStoreItems)
 
         Dim objLVItem As ListViewItem
@@ -1154,12 +1143,9 @@ Public Class FrmGroceryList
     ''' blocked too.
     ''' </summary>
     Public Sub HandleListIncrementQuantity()
-        Dim lngDeptID As Long
         Dim lngListItemID As Long
-        Dim dblQuantity As Double
-        Dim strName As String
 
-        Dim objItem, objItem1 As CItem
+        Dim objItem As CItem
         Dim objList As New CList(objFileListItems, objFileStoreItems)
 
         Dim objLVItem As ListViewItem
@@ -1280,13 +1266,9 @@ Public Class FrmGroceryList
     ''' </summary>
     Public Sub HandleListDecrementQuantity()
 
-        Dim lngDeptID As Long
         Dim lngListItemID As Long
-        Dim dblQuantity As Double
-        Dim decPrice As Double
-        Dim strName As String
 
-        Dim objItem, objItem1 As CItem
+        Dim objItem As CItem
         Dim objList As New CList(objFileListItems, objFileStoreItems)
 
         Dim objLVItem As ListViewItem
