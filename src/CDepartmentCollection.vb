@@ -64,15 +64,15 @@ Public Class CDepartmentCollection
         'Bubble Sort  
 
         Dim blnDone As Boolean
-        Dim lngX As Integer
+        Dim intIndex As Integer
 
         Do
 
             blnDone = True
 
-            For lngX = 0 To List.Count - 2
-                If UCase(Me(lngX).strName) > UCase(Me(lngX + 1).strName) Then
-                    SwapItems(lngX, lngX + 1)
+            For intIndex = 0 To List.Count - 2
+                If UCase(Me(intIndex).strName) > UCase(Me(intIndex + 1).strName) Then
+                    SwapItems(intIndex, intIndex + 1)
                     blnDone = False
                 End If
             Next

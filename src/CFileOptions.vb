@@ -70,17 +70,17 @@ Public Class CFileOptions
     Public Function GetValue(ByVal strName As String) As String
         Dim srOptions As StreamReader = Nothing
         Dim strData As String
-        Dim bldgStop As Boolean = False
+        Dim blnStop As Boolean = False
         Dim strReturnValue As String = String.Empty
         Try
             If File.Exists(c_strDataDirectory & c_strFileName) Then
                 srOptions = New StreamReader(c_strDataDirectory & c_strFileName)
                 'start at the beginning of the file looking for the record with the name specified in the call.
-                While (srOptions.Peek <> -1) And Not bldgStop
+                While (srOptions.Peek <> -1) And Not blnStop
                     strData = srOptions.ReadLine
                     'does this record have the name that is in the call to this method.
                     If strFieldValue(strData, 1, c_strDelimiter) = strName Then
-                        bldgStop = True 'stop looking because we found our record
+                        blnStop = True 'stop looking because we found our record
                         strReturnValue = strFieldValue(strData, 2, c_strDelimiter)
                     End If
                 End While

@@ -23,7 +23,7 @@ Public Class CFileStoreItems
     ''' Returns one more than the highest number in the file, or 1 for a missing or empty file.
     ''' Every new item is written as shown, with field 7 True.
     ''' </summary>
-    Public Function Add(ByVal strName As String, ByVal decPrice As Decimal, ByVal lngDeptID As Long, ByVal strPackagType As String, ByVal blnSoldByWeight As Boolean, ByVal lngStoreID As Long, ByVal lngImportedItemID As Long) As Long
+    Public Function Add(ByVal strName As String, ByVal decPrice As Decimal, ByVal lngDeptID As Long, ByVal strPackageType As String, ByVal blnSoldByWeight As Boolean, ByVal lngStoreID As Long, ByVal lngImportedItemID As Long) As Long
 
 #Region "Vars"
         Dim lngMaxID As Long = 0
@@ -57,7 +57,7 @@ Public Class CFileStoreItems
             ' package type, and the price is written in the invariant culture, so no field splits.
             swWriter = New StreamWriter(c_strDataDirectory & c_strFileName, True)
             With swWriter
-                .WriteLine(lngNewID & c_strDelimiter & Replace(strName, c_strDelimiter, String.Empty) & c_strDelimiter & decPrice.ToString(CultureInfo.InvariantCulture) & c_strDelimiter & lngDeptID & c_strDelimiter & Replace(strPackagType, c_strDelimiter, String.Empty) & c_strDelimiter & blnSoldByWeight & c_strDelimiter & True & c_strDelimiter & lngStoreID & c_strDelimiter & lngImportedItemID)
+                .WriteLine(lngNewID & c_strDelimiter & Replace(strName, c_strDelimiter, String.Empty) & c_strDelimiter & decPrice.ToString(CultureInfo.InvariantCulture) & c_strDelimiter & lngDeptID & c_strDelimiter & Replace(strPackageType, c_strDelimiter, String.Empty) & c_strDelimiter & blnSoldByWeight & c_strDelimiter & True & c_strDelimiter & lngStoreID & c_strDelimiter & lngImportedItemID)
             End With
             swWriter.Close()
 

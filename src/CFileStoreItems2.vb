@@ -21,7 +21,7 @@ Public Class CFileStoreItems2
     fs.Close()
   End Sub
 
-  Public Function Add(ByVal strName As String, ByVal decPrice As Decimal, ByVal lngDeptID As Long, ByVal strPackagType As String, _
+  Public Function Add(ByVal strName As String, ByVal decPrice As Decimal, ByVal lngDeptID As Long, ByVal strPackageType As String, _
    ByVal blnSoldByWeight As Boolean, ByVal lngStoreID As Long, ByVal lngImportedItemID As Long) As Long
     Dim lngMaxID As Long = 0
     Dim lngID As Long = 0
@@ -45,7 +45,7 @@ Public Class CFileStoreItems2
     With New IO.StreamWriter(fs)
       ' New items are always written shown. Commas are dropped from the name and package type,
       ' and the price is written in the invariant culture, so no field splits.
-      .WriteLine(CStr(lngStoreItemID) & c_strDelimiter & Replace(strName, c_strDelimiter, String.Empty) & c_strDelimiter & decPrice.ToString(CultureInfo.InvariantCulture) & c_strDelimiter & lngDeptID & c_strDelimiter & Replace(strPackagType, c_strDelimiter, String.Empty) & c_strDelimiter & _
+      .WriteLine(CStr(lngStoreItemID) & c_strDelimiter & Replace(strName, c_strDelimiter, String.Empty) & c_strDelimiter & decPrice.ToString(CultureInfo.InvariantCulture) & c_strDelimiter & lngDeptID & c_strDelimiter & Replace(strPackageType, c_strDelimiter, String.Empty) & c_strDelimiter & _
        blnSoldByWeight & c_strDelimiter & True & c_strDelimiter & lngStoreID & c_strDelimiter & lngImportedItemID)
       ' The writer is never closed, so without Flush the line would stay in its buffer.
       .Flush()
@@ -169,7 +169,7 @@ Public Class CFileStoreItems2
   Public Function GetStoreDeptItemsShown(ByVal lngStoreID As Long, ByVal lngDeptID As Long) As CItemCollection
     Dim objNewItem As CItem
     Dim objReader As IO.StreamReader
-    Dim strStoreItemID As String = String.Empty
+    Dim strImportedItemID As String = String.Empty
     Dim colItems As New CItemCollection
 
     fs.Seek(0, IO.SeekOrigin.Begin)
@@ -193,11 +193,11 @@ Public Class CFileStoreItems2
         objNewItem.blnShow = True
         objNewItem.lngStoreID = lngStoreID
 
-        strStoreItemID = strFieldValue(Line, 9)
-        If strStoreItemID = String.Empty Then
+        strImportedItemID = strFieldValue(Line, 9)
+        If strImportedItemID = String.Empty Then
           objNewItem.lngImportedItemID = 0
         Else
-          objNewItem.lngImportedItemID = CType(strStoreItemID, Long)
+          objNewItem.lngImportedItemID = CType(strImportedItemID, Long)
         End If
 
         colItems.Add(objNewItem)

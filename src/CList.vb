@@ -10,10 +10,7 @@ Public Class CList
   Private m_lngID As Long
   Private m_strName As String
   Private m_datDate As Date
-  ''' <summary>
-  ''' Holds the tax rate behind dblTaxRate.
-  ''' </summary>
-  Private m_datTaxRate As Double
+  Private m_dblTaxRate As Double
   Private m_lngStoreID As Long
   Private objFileListItems As CFileListItems2
   Private objFileStoreItems As CFileStoreItems2
@@ -50,10 +47,10 @@ Public Class CList
   End Property
   Public Property dblTaxRate() As Double
     Get
-      Return m_datTaxRate
+      Return m_dblTaxRate
     End Get
     Set(ByVal Value As Double)
-      m_datTaxRate = Value
+      m_dblTaxRate = Value
     End Set
   End Property
   Public ReadOnly Property lngStoreID() As Long
@@ -336,7 +333,7 @@ Public Class CList
     Dim lngListItemIDs() As Long
     Dim inti As Integer
     Dim blnShow As Boolean
-    Dim lngSortOrder, lngStoreID As Long
+    Dim lngStoreID, lngImportedDeptID As Long
 
     'Get list of ListItemIDs  
     lngListItemIDs = a_GetListItemIDs()
@@ -348,8 +345,8 @@ Public Class CList
         lngDeptID = lngGetStoreItemDeptID(lngItemID)
         ' Linear check against the departments gathered so far.
         If Not blnDeptExists(lngDeptID, objDepartments) Then
-          objFileDepartments.GetDepartment(lngDeptID, strName, blnShow, lngSortOrder, lngStoreID)
-          objDepartments.Add(lngDeptID, strName, blnShow, lngSortOrder, lngStoreID)
+          objFileDepartments.GetDepartment(lngDeptID, strName, blnShow, lngStoreID, lngImportedDeptID)
+          objDepartments.Add(lngDeptID, strName, blnShow, lngStoreID, lngImportedDeptID)
         End If
       Next
     End If
@@ -366,8 +363,8 @@ Public Class CList
     Dim dblQuantity As Double
     Dim lngListItemIDs() As Long
     Dim inti As Integer
-    Dim blnSoldByWeight, blnShow, blnDefault As Boolean
-    Dim lngSortOrder, lngStoreID, lngDeptStoreID As Long
+    Dim blnSoldByWeight, blnShow, blnDeptShow As Boolean
+    Dim lngDeptStoreID, lngStoreID, lngImportedDeptID As Long
     Dim strItemName As String = String.Empty
     Dim strDeptName, strPackageType As String
     strDeptName = String.Empty
@@ -389,7 +386,7 @@ Public Class CList
                                     decStorePrice, lngItemDeptID, strPackageType, _
                                     blnSoldByWeight, blnShow, lngStoreID)
           objFileDepartments.GetDepartment(lngItemDeptID, strDeptName, _
-                                           blnDefault, lngSortOrder, lngDeptStoreID)
+                                           blnDeptShow, lngDeptStoreID, lngImportedDeptID)
           objItems.Add(lngItemID, lngID, strItemName, decPrice, _
                        dblQuantity, lngItemDeptID, strDeptName, strPackageType, _
                        blnSoldByWeight, blnShow, lngStoreID)
@@ -412,10 +409,10 @@ Public Class CList
     Dim strItemName As String
     Dim lngListItemIDs() As Long
     Dim inti As Integer
-    Dim blnSoldByWeight, blnShow, blnDefault As Boolean
-    Dim lngSortOrder, lngStoreID, lngDeptStoreID As Long
+    Dim blnSoldByWeight, blnShow, blnDeptShow As Boolean
+    Dim lngDeptStoreID, lngStoreID, lngImportedDeptID As Long
     strItemName = String.Empty
-    Dim strDeptIgnoreName As String = String.Empty
+    Dim strPackageType As String = String.Empty
     Dim strDeptName As String = String.Empty
     Dim objFileDepartments As New CFileDepartments()
 
@@ -428,15 +425,14 @@ Public Class CList
         GetItem(lngID, lngItemID, decPrice, dblQuantity)
         lngDeptID = lngGetStoreItemDeptID(lngItemID)
         objFileStoreItems.GetItem(lngItemID, strItemName, _
-                        decStorePrice, lngDeptID, strDeptIgnoreName, _
+                        decStorePrice, lngDeptID, strPackageType, _
                         blnSoldByWeight, blnShow, lngStoreID)
         objFileDepartments.GetDepartment(lngDeptID, strDeptName, _
-                                         blnDefault, lngSortOrder, _
-                                         lngDeptStoreID)
-        ' The fifth value read from the store item is passed on as the package type.
+                                         blnDeptShow, lngDeptStoreID, _
+                                         lngImportedDeptID)
         objItems.Add(lngItemID, lngID, strItemName, _
                      decPrice, dblQuantity, lngDeptID, strDeptName, _
-                     strDeptIgnoreName, blnSoldByWeight, blnShow, lngStoreID)
+                     strPackageType, blnSoldByWeight, blnShow, lngStoreID)
       Next
     End If
     Return objItems

@@ -51,9 +51,9 @@ Public Class CListCollection
   ''' Exchanges two positions through a temporary reference.
   ''' </summary>
   Private Sub SwapItems(ByVal intIndex1 As Integer, ByVal intIndex2 As Integer)
-    Dim objFile As CList
-    objFile = CType(List.Item(intIndex1), CList)
+    Dim objList As CList
+    objList = CType(List.Item(intIndex1), CList)
     List.Item(intIndex1) = List.Item(intIndex2)
-    List.Item(intIndex2) = objFile
+    List.Item(intIndex2) = objList
   End Sub
 End Class

@@ -72,9 +72,9 @@ Public Class CRptFxGroceryList
 
     Private Sub pDoc_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles pDoc.PrintPage
 
-        Dim lngCurY As Single = 0
-        Dim lngExtraSpace As Single = 0
-        Dim lngCurX As Single = e.MarginBounds.Left
+        Dim sngCurY As Single = 0
+        Dim sngExtraSpace As Single = 0
+        Dim sngCurX As Single = e.MarginBounds.Left
         Dim topMargin As Single = e.MarginBounds.Top
 
         ' standard margins
@@ -134,54 +134,54 @@ Public Class CRptFxGroceryList
 
         ' There is always at least one more page to print
         e.HasMorePages = True
-        lngCurY = topMargin
+        sngCurY = topMargin
 
 
         ' print the demo header if this is a demo version
         If displayReportHeader Then
             If g_blnIsDemo Then
                 ' write a marquee header
-                lngCurY += write.WriteText("Demo Version", font2, redBrush, strFormat, lngCurX, lngCurY, reportWidth, False, e)
-                lngCurY += 10
+                sngCurY += write.WriteText("Demo Version", font2, redBrush, strFormat, sngCurX, sngCurY, reportWidth, False, e)
+                sngCurY += 10
 
-                lngCurY += write.WriteText("Thank you for trying Grocery List Organizer", font3, blackBrush, strFormat, lngCurX, lngCurY, reportWidth, False, e)
-                lngCurY += write.WriteText("The demo has the following restrictions:", font3, blackBrush, strFormat, lngCurX, lngCurY, reportWidth, False, e)
-                lngCurY += 10
+                sngCurY += write.WriteText("Thank you for trying Grocery List Organizer", font3, blackBrush, strFormat, sngCurX, sngCurY, reportWidth, False, e)
+                sngCurY += write.WriteText("The demo has the following restrictions:", font3, blackBrush, strFormat, sngCurX, sngCurY, reportWidth, False, e)
+                sngCurY += 10
 
-                write.WriteBullet(lngCurX + 10, lngCurY + 5, e)
-                lngCurY += write.WriteText("No more than 50 items may be added to a", font3, blackBrush, strFormat, lngCurX + 15, lngCurY, reportWidth, False, e)
-                lngCurY += write.WriteText("shopping list", font3, blackBrush, strFormat, lngCurX + 15, lngCurY, reportWidth, False, e)
-                lngCurY += 10
+                write.WriteBullet(sngCurX + 10, sngCurY + 5, e)
+                sngCurY += write.WriteText("No more than 50 items may be added to a", font3, blackBrush, strFormat, sngCurX + 15, sngCurY, reportWidth, False, e)
+                sngCurY += write.WriteText("shopping list", font3, blackBrush, strFormat, sngCurX + 15, sngCurY, reportWidth, False, e)
+                sngCurY += 10
 
-                write.WriteBullet(lngCurX + 10, lngCurY + 5, e)
-                lngCurY += write.WriteText("Printed grocery lists contain this message", font3, blackBrush, strFormat, lngCurX + 15, lngCurY, reportWidth, False, e)
-                lngCurY += 10
+                write.WriteBullet(sngCurX + 10, sngCurY + 5, e)
+                sngCurY += write.WriteText("Printed grocery lists contain this message", font3, blackBrush, strFormat, sngCurX + 15, sngCurY, reportWidth, False, e)
+                sngCurY += 10
 
-                write.WriteBullet(lngCurX + 10, lngCurY + 5, e)
-                lngCurY += write.WriteText("A dialog box is displayed on startup that", font3, blackBrush, strFormat, lngCurX + 15, lngCurY, reportWidth, False, e)
-                lngCurY += write.WriteText("cannot be closed for 20 seconds", font3, blackBrush, strFormat, lngCurX + 15, lngCurY, reportWidth, False, e)
-                lngCurY += 10
+                write.WriteBullet(sngCurX + 10, sngCurY + 5, e)
+                sngCurY += write.WriteText("A dialog box is displayed on startup that", font3, blackBrush, strFormat, sngCurX + 15, sngCurY, reportWidth, False, e)
+                sngCurY += write.WriteText("cannot be closed for 20 seconds", font3, blackBrush, strFormat, sngCurX + 15, sngCurY, reportWidth, False, e)
+                sngCurY += 10
 
 
-                lngCurY += write.WriteText("To order your registration number and", font3, blackBrush, strFormat, lngCurX, lngCurY, reportWidth, False, e)
-                lngCurY += write.WriteText("upgrade to the full version please go", font3, blackBrush, strFormat, lngCurX, lngCurY, reportWidth, False, e)
-                lngCurY += write.WriteText("to www.shoppinglistsoft.example or call 555-0147", font3, blackBrush, strFormat, lngCurX, lngCurY, reportWidth, False, e)
+                sngCurY += write.WriteText("To order your registration number and", font3, blackBrush, strFormat, sngCurX, sngCurY, reportWidth, False, e)
+                sngCurY += write.WriteText("upgrade to the full version please go", font3, blackBrush, strFormat, sngCurX, sngCurY, reportWidth, False, e)
+                sngCurY += write.WriteText("to www.shoppinglistsoft.example or call 555-0147", font3, blackBrush, strFormat, sngCurX, sngCurY, reportWidth, False, e)
 
-                lngCurY += 15
+                sngCurY += 15
 
 
             End If
             ' title and date
-            lngCurY += write.WriteText("Grocery List", font1, blackBrush, strFormat, lngCurX, lngCurY, reportWidth, False, e)
-            lngCurY += write.WriteText("Name: " + listToPrint.strName, font3, blackBrush, strFormat, lngCurX, lngCurY, reportWidth, False, e)
-            lngCurY += write.WriteText("Date: " + listToPrint.datDate.ToLongDateString, font3, blackBrush, strFormat, lngCurX, lngCurY, reportWidth, False, e)
-            lngCurY += 10
+            sngCurY += write.WriteText("Grocery List", font1, blackBrush, strFormat, sngCurX, sngCurY, reportWidth, False, e)
+            sngCurY += write.WriteText("Name: " + listToPrint.strName, font3, blackBrush, strFormat, sngCurX, sngCurY, reportWidth, False, e)
+            sngCurY += write.WriteText("Date: " + listToPrint.datDate.ToLongDateString, font3, blackBrush, strFormat, sngCurX, sngCurY, reportWidth, False, e)
+            sngCurY += 10
 
             ' column headers
-            write.WriteText("Item", font4, blackBrush, strFormat, lngCurX + itemColumnX, lngCurY, itemColumnWidth, False, e)
-            write.WriteText("Qty", font4, blackBrush, strFormat, lngCurX + qtyColumnX, lngCurY, qtyColumnWidth, False, e)
-            write.WriteText("Unit", font4, blackBrush, strFormat, lngCurX + unitColumnX, lngCurY, unitColumnWidth, False, e)
-            lngCurY += write.WriteText("Price", font4, blackBrush, strFormat, lngCurX + priceColumnX, lngCurY, priceColumnWidth, False, e)
+            write.WriteText("Item", font4, blackBrush, strFormat, sngCurX + itemColumnX, sngCurY, itemColumnWidth, False, e)
+            write.WriteText("Qty", font4, blackBrush, strFormat, sngCurX + qtyColumnX, sngCurY, qtyColumnWidth, False, e)
+            write.WriteText("Unit", font4, blackBrush, strFormat, sngCurX + unitColumnX, sngCurY, unitColumnWidth, False, e)
+            sngCurY += write.WriteText("Price", font4, blackBrush, strFormat, sngCurX + priceColumnX, sngCurY, priceColumnWidth, False, e)
 
             ' print the fold here line and center text if this is not the large-text version
             If Not blnLargeText Then
@@ -189,10 +189,10 @@ Public Class CRptFxGroceryList
                 penBlack.DashStyle = Drawing2D.DashStyle.Dash
                 ' The dashed fold line sits 10 units right of the report column, so it clears the
                 ' price column at any reportWidth.
-                e.Graphics.DrawLine(penBlack, lngCurX + reportWidth + 10, topMargin + 30, lngCurX + reportWidth + 10, e.MarginBounds.Bottom - 30)
+                e.Graphics.DrawLine(penBlack, sngCurX + reportWidth + 10, topMargin + 30, sngCurX + reportWidth + 10, e.MarginBounds.Bottom - 30)
                 ' The vertical caption is placed at half the physical page height, not the margin
                 ' bounds.
-                e.Graphics.DrawString("Fold Here", font3, blackBrush, lngCurX + reportWidth + 10, CInt(e.PageBounds.Height / 2), strFormatVertical)
+                e.Graphics.DrawString("Fold Here", font3, blackBrush, sngCurX + reportWidth + 10, CInt(e.PageBounds.Height / 2), strFormatVertical)
             End If
             ' The report header goes on the first page only; Init sets this back for a new run.
             displayReportHeader = False
@@ -207,7 +207,7 @@ Public Class CRptFxGroceryList
                 Dim listItem As CItem = items.Item(Me.currentItem)
                 If listItem.strDeptName <> lastDepartmentName Then
                     ' check for bottom margin, before printing the department name
-                    If lngCurY + font5.GetHeight(e.Graphics) > e.MarginBounds.Bottom Then
+                    If sngCurY + font5.GetHeight(e.Graphics) > e.MarginBounds.Bottom Then
                         Exit Do
                     End If
 
@@ -215,17 +215,17 @@ Public Class CRptFxGroceryList
                     ' fit, the next page starts that department's rows without repeating the
                     ' heading.
                     lastDepartmentName = listItem.strDeptName
-                    lngCurY += write.WriteText(listItem.strDeptName, font5, blackBrush, strFormat, lngCurX, lngCurY, reportWidth, False, e)
+                    sngCurY += write.WriteText(listItem.strDeptName, font5, blackBrush, strFormat, sngCurX, sngCurY, reportWidth, False, e)
                 End If
 
-                If lngCurY + font6.GetHeight(e.Graphics) > e.MarginBounds.Bottom Then
+                If sngCurY + font6.GetHeight(e.Graphics) > e.MarginBounds.Bottom Then
                     Exit Do
                 End If
                 ' Only the price call's height advances Y, so all four cells share one baseline.
-                write.WriteText(listItem.strName, font6, blackBrush, strFormat, lngCurX + itemColumnX, lngCurY, itemColumnWidth, False, e)
-                write.WriteText(listItem.dblQuantity.ToString, font6, blackBrush, strFormatRight, lngCurX + qtyColumnX, lngCurY, qtyColumnWidth, False, e)
-                write.WriteText(listItem.strPackageType, font6, blackBrush, strFormat, lngCurX + unitColumnX, lngCurY, unitColumnWidth, False, e)
-                lngCurY += write.WriteText(listItem.decExtendedPrice.ToString("c"), font6, blackBrush, strFormatRight, lngCurX + priceColumnX, lngCurY, priceColumnWidth, False, e)
+                write.WriteText(listItem.strName, font6, blackBrush, strFormat, sngCurX + itemColumnX, sngCurY, itemColumnWidth, False, e)
+                write.WriteText(listItem.dblQuantity.ToString, font6, blackBrush, strFormatRight, sngCurX + qtyColumnX, sngCurY, qtyColumnWidth, False, e)
+                write.WriteText(listItem.strPackageType, font6, blackBrush, strFormat, sngCurX + unitColumnX, sngCurY, unitColumnWidth, False, e)
+                sngCurY += write.WriteText(listItem.decExtendedPrice.ToString("c"), font6, blackBrush, strFormatRight, sngCurX + priceColumnX, sngCurY, priceColumnWidth, False, e)
 
 
                 ' increment to the next record
@@ -244,48 +244,48 @@ Public Class CRptFxGroceryList
         If Me.displayReportFooter And displayingDetails = False Then
             ' calculate the height of the footer
             ' and find out if it fits on the page
-            lngExtraSpace += 6
-            lngExtraSpace += 8
-            lngExtraSpace += font5.GetHeight(e.Graphics)
-            lngExtraSpace += 10
-            lngExtraSpace += font5.GetHeight(e.Graphics)
-            lngExtraSpace += font5.GetHeight(e.Graphics)
-            lngExtraSpace += font5.GetHeight(e.Graphics)
+            sngExtraSpace += 6
+            sngExtraSpace += 8
+            sngExtraSpace += font5.GetHeight(e.Graphics)
+            sngExtraSpace += 10
+            sngExtraSpace += font5.GetHeight(e.Graphics)
+            sngExtraSpace += font5.GetHeight(e.Graphics)
+            sngExtraSpace += font5.GetHeight(e.Graphics)
 
             If g_blnIsDemo Then
-                lngExtraSpace += 10
-                lngExtraSpace += font3.GetHeight(e.Graphics)
-                lngExtraSpace += font3.GetHeight(e.Graphics)
+                sngExtraSpace += 10
+                sngExtraSpace += font3.GetHeight(e.Graphics)
+                sngExtraSpace += font3.GetHeight(e.Graphics)
             End If
-            lngExtraSpace += 30
+            sngExtraSpace += 30
 
-            If lngExtraSpace + lngCurY > e.MarginBounds.Bottom Then
+            If sngExtraSpace + sngCurY > e.MarginBounds.Bottom Then
                 ' time to start a new page
                 e.HasMorePages = True
             Else
-                lngCurY += 6
+                sngCurY += 6
 
                 'draw a line
-                e.Graphics.DrawLine(New Pen(Color.Black, 2), lngCurX, lngCurY, lngCurX + reportWidth, lngCurY)
-                lngCurY += 8
+                e.Graphics.DrawLine(New Pen(Color.Black, 2), sngCurX, sngCurY, sngCurX + reportWidth, sngCurY)
+                sngCurY += 8
                 ' The count sits in a 40-wide box starting right after the 59-wide Items: label
                 ' box.
-                write.WriteText(listToPrint.lngItemCount.ToString, font6, blackBrush, strFormat, lngCurX + 59, lngCurY, 40, False, e)
-                lngCurY += write.WriteText("Items:", font5, blackBrush, strFormat, lngCurX, lngCurY, 59, False, e)
-                lngCurY += 10
-                write.WriteText(listToPrint.decSubTotal.ToString("c"), font6, blackBrush, strFormatRight, lngCurX + priceColumnX, lngCurY, priceColumnWidth, False, e)
-                lngCurY += write.WriteText("Subtotal:", font5, blackBrush, strFormat, lngCurX, lngCurY, 100, False, e)
-                write.WriteText(listToPrint.decTax.ToString("c"), font6, blackBrush, strFormatRight, lngCurX + priceColumnX, lngCurY, priceColumnWidth, False, e)
-                lngCurY += write.WriteText("Tax:", font5, blackBrush, strFormat, lngCurX, lngCurY, 100, False, e)
-                write.WriteText(listToPrint.decTotal.ToString("c"), font6, blackBrush, strFormatRight, lngCurX + priceColumnX, lngCurY, priceColumnWidth, False, e)
-                lngCurY += write.WriteText("Total:", font5, blackBrush, strFormat, lngCurX, lngCurY, 100, False, e)
+                write.WriteText(listToPrint.lngItemCount.ToString, font6, blackBrush, strFormat, sngCurX + 59, sngCurY, 40, False, e)
+                sngCurY += write.WriteText("Items:", font5, blackBrush, strFormat, sngCurX, sngCurY, 59, False, e)
+                sngCurY += 10
+                write.WriteText(listToPrint.decSubTotal.ToString("c"), font6, blackBrush, strFormatRight, sngCurX + priceColumnX, sngCurY, priceColumnWidth, False, e)
+                sngCurY += write.WriteText("Subtotal:", font5, blackBrush, strFormat, sngCurX, sngCurY, 100, False, e)
+                write.WriteText(listToPrint.decTax.ToString("c"), font6, blackBrush, strFormatRight, sngCurX + priceColumnX, sngCurY, priceColumnWidth, False, e)
+                sngCurY += write.WriteText("Tax:", font5, blackBrush, strFormat, sngCurX, sngCurY, 100, False, e)
+                write.WriteText(listToPrint.decTotal.ToString("c"), font6, blackBrush, strFormatRight, sngCurX + priceColumnX, sngCurY, priceColumnWidth, False, e)
+                sngCurY += write.WriteText("Total:", font5, blackBrush, strFormat, sngCurX, sngCurY, 100, False, e)
 
 
                 If g_blnIsDemo Then
-                    lngCurY += 10
-                    lngCurY += write.WriteText("If you find this program useful,", font3, blackBrush, strFormat, lngCurX + 15, lngCurY, reportWidth, False, e)
+                    sngCurY += 10
+                    sngCurY += write.WriteText("If you find this program useful,", font3, blackBrush, strFormat, sngCurX + 15, sngCurY, reportWidth, False, e)
 
-                    lngCurY += write.WriteText("please buy the full version!", font3, blackBrush, strFormat, lngCurX + 15, lngCurY, reportWidth, False, e)
+                    sngCurY += write.WriteText("please buy the full version!", font3, blackBrush, strFormat, sngCurX + 15, sngCurY, reportWidth, False, e)
                 End If
 
                 e.HasMorePages = False

@@ -39,8 +39,8 @@ Public Class CRptStatistics
         Dim dblAvgItems As Double = 0
         ' Because this starts at 0, a list with no items never becomes the list with the most
         ' items.
-        Dim lngMostItemsOnList As Integer = 0
-        Dim lngLeastItemsOnList As Integer = Integer.MaxValue 'Sets the first value to the highest value then makes the next value smaller.
+        Dim intMostItemsOnList As Integer = 0
+        Dim intLeastItemsOnList As Integer = Integer.MaxValue 'Sets the first value to the highest value then makes the next value smaller.
         Dim lngMostItemsListID As Long = 0
         Dim lngLeastItemsListID As Long = 0
         Dim decTotal As Decimal
@@ -50,17 +50,17 @@ Public Class CRptStatistics
         Dim dblAvgSpent As Double = 0
         Dim frmProgress As FrmReportProgress
         Dim intCurrentList As Integer = 0
-        Dim colListIDs As CListCollection
+        Dim colLists As CListCollection
 
         frmProgress = New FrmReportProgress
         frmProgress.Show()
         frmProgress.Update()
-        colListIDs = objSavedLists.objGetStoreLists(lngStoreID, objFileListItems, objFileStoreItems)
+        colLists = objSavedLists.objGetStoreLists(lngStoreID, objFileListItems, objFileStoreItems)
         ' Value runs from 1 to Count, one step per saved list, including lists outside the
         ' date range.
         frmProgress.pbStatus.Minimum = 1
-        frmProgress.pbStatus.Maximum = colListIDs.Count
-        For Each objNewList In colListIDs
+        frmProgress.pbStatus.Maximum = colLists.Count
+        For Each objNewList In colLists
             intCurrentList = intCurrentList + 1
             frmProgress.pbStatus.Value = intCurrentList
             frmProgress.lblStatus.Text = "Processing " & objNewList.strLongName
@@ -91,13 +91,13 @@ Public Class CRptStatistics
                     strLeastExpensiveListName = objNewList.strName
                     datLeastExpensiveListDate = objNewList.datDate
                 End If
-                If intNumItems > lngMostItemsOnList Then
+                If intNumItems > intMostItemsOnList Then
                     lngMostItemsListID = objNewList.lngID
-                    lngMostItemsOnList = intNumItems
+                    intMostItemsOnList = intNumItems
                 End If
-                If intNumItems < lngLeastItemsOnList Then
+                If intNumItems < intLeastItemsOnList Then
                     lngLeastItemsListID = objNewList.lngID
-                    lngLeastItemsOnList = intNumItems
+                    intLeastItemsOnList = intNumItems
                 End If
 
                 ' Items from every list in range are merged into one running collection, keyed
@@ -122,7 +122,7 @@ Public Class CRptStatistics
         dstReportData = CreateDataset(datBegin, datEnd, intNumLists, decTotalSpent, dblAvgSpent, intItemCount, dblAvgItems, lngMostExpensiveListID, decMostExpensiveListTotal, _
                                              strMostExpensiveListName, datMostExpensiveListDate, lngLeastExpensiveListID, _
                                              decLeastExpensiveListTotal, strLeastExpensiveListName, datLeastExpensiveListDate, _
-                                             lngMostItemsOnList, lngLeastItemsOnList, objItemCollection)
+                                             intMostItemsOnList, intLeastItemsOnList, objItemCollection)
         frmProgress.lblStatus.Text = "Displaying Report..."
         frmProgress.lblStatus.Update()
 
@@ -445,7 +445,7 @@ Public Class CRptStatistics
         ' column from a column in the child table in the DataSet.
         Dim colParentColumn As DataColumn
         Dim colChildColumn As DataColumn
-        Dim relCustomersAndOrders As DataRelation
+        Dim relItemsBoughtMost As DataRelation
         colParentColumn = dstReportData.Tables("ReportData").Columns("ReportID")
 
         colChildColumn = dstReportData.Tables("ItemsBoughtMost").Columns("ReportID")
@@ -454,12 +454,12 @@ Public Class CRptStatistics
         ''the parent column that holds the values as the second parameter, and the
         ''child column that holds the values as the third parameter. Note that the values in the columns
         ''have to be of the same data type.
-        relCustomersAndOrders = _
+        relItemsBoughtMost = _
          New DataRelation("ItemsBoughtMost", colParentColumn, colChildColumn)
 
         ' The relation is only created here. The caller must add it to
         ' dstReportData.Relations.
-        Return relCustomersAndOrders
+        Return relItemsBoughtMost
     End Function
 
 End Class

@@ -8,20 +8,19 @@ Public Class CSavedLists
         Dim objFileLists As New CFileLists
         Dim lngListIDs() As Long
         Dim datCurrentDate As Date
-        Dim dblCurrentTip As Double
+        Dim dblCurrentTaxRate As Double
         Dim i As Integer
         Dim lngCurrentListID As Long
         Dim objList As CList
         Dim objListCollection As New CListCollection
-        Dim strListName As String = String.Empty
-        Dim strListLongName As String = String.Empty
+        Dim strCurrentListName As String = String.Empty
 
         lngListIDs = objFileLists.a_GetStoreListIDs(lngStoreID)
         ' With no list IDs, an empty collection is returned.
         If lngListIDs Is Nothing = False Then
             For i = 0 To lngListIDs.Length - 1
                 lngCurrentListID = lngListIDs(i)
-                objFileLists.GetList(lngCurrentListID, strListLongName, datCurrentDate, dblCurrentTip, lngStoreID)
+                objFileLists.GetList(lngCurrentListID, strCurrentListName, datCurrentDate, dblCurrentTaxRate, lngStoreID)
 
                 objList = New CList(objFileListItems, objFileStoreItems)
                 objList.Load(lngCurrentListID)

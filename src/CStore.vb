@@ -357,15 +357,15 @@ Public Class CStore
     ''' ends and the function returns the default False.
     ''' </summary>
     Public Function ExistsDepartment(ByVal lngDepartmentID As Long) As Boolean
-        Dim intDommyIndex As Integer
+        Dim intDepartmentIndex As Integer
         Dim alngDeptIDs() As Long
         Dim lngThisDeptID As Long
 
         Dim objFileDepartments As New CFileDepartments
         alngDeptIDs = objFileDepartments.a_GetDepartmentIDsShown(Me.lngID)
         If alngDeptIDs Is Nothing = False Then
-            For intDommyIndex = 0 To alngDeptIDs.Length - 1
-                lngThisDeptID = alngDeptIDs(intDommyIndex)
+            For intDepartmentIndex = 0 To alngDeptIDs.Length - 1
+                lngThisDeptID = alngDeptIDs(intDepartmentIndex)
                 If lngThisDeptID = lngDepartmentID Then
                     Return True
                 End If
@@ -591,13 +591,13 @@ Public Class CStore
 
         Dim objTextFile As System.IO.StreamReader = Nothing
         Dim strLine As String
-        Dim obSelectedStore As CStore
+        Dim objSelectedStore As CStore
         Dim objDepartments As CDepartmentCollection
         Dim objDepartment As CDepartment
         Dim objImportedItem As CItem
         Dim objFileItem As CItem
         Dim objItems As CItemCollection
-        obSelectedStore = New CStore(objFileStoreItems)
+        objSelectedStore = New CStore(objFileStoreItems)
         ' These objects are reused for every line, so each field is reassigned from the line
         ' before it is used.
         objDepartment = New CDepartment
@@ -607,14 +607,14 @@ Public Class CStore
         Try
             objTextFile = New System.IO.StreamReader(strFilePath)
 
-            obSelectedStore.Load(lngStoreId)
-            obSelectedStore.strName = strStoreName
-            obSelectedStore.Save()
+            objSelectedStore.Load(lngStoreId)
+            objSelectedStore.strName = strStoreName
+            objSelectedStore.Save()
             ' Both collections are read once, before the file, hidden rows included so that a
             ' department or item hidden here is matched rather than added again. New departments
             ' are appended so that items later in the file can map to them.
-            objDepartments = obSelectedStore.objGetDeparments(True)
-            objItems = obSelectedStore.objGetAllItems(True)
+            objDepartments = objSelectedStore.objGetDeparments(True)
+            objItems = objSelectedStore.objGetAllItems(True)
 
             While objTextFile.Peek <> -1
                 strLine = objTextFile.ReadLine
@@ -644,16 +644,16 @@ Public Class CStore
 
                     If objDepartments.ImportedDeptIDExists(lngStoreId, objDepartment.lngID) = True Then
                         lngDeptID = objDepartments.GetImportedDeptDeptID(lngStoreId, objDepartment.lngID)
-                        obSelectedStore.UpdateDepartment(lngDeptID, objDepartment.strName)
+                        objSelectedStore.UpdateDepartment(lngDeptID, objDepartment.strName)
                         If objDepartment.blnShow = False Then
                             ' Hiding a department also hides its shown items, which at this point
                             ' are only those already in the store.
-                            obSelectedStore.HideDepartment(lngDeptID)
+                            objSelectedStore.HideDepartment(lngDeptID)
                         End If
                     Else
-                        lngDeptID = obSelectedStore.AddDepartment(objDepartment.strName, objDepartment.lngID)
+                        lngDeptID = objSelectedStore.AddDepartment(objDepartment.strName, objDepartment.lngID)
                         If objDepartment.blnShow = False Then
-                            obSelectedStore.HideDepartment(lngDeptID)
+                            objSelectedStore.HideDepartment(lngDeptID)
                         End If
                         ' Add the new department to the objDepartments collection.
                         objDepartments.Add(lngDeptID, objDepartment.strName, _
@@ -689,12 +689,12 @@ Public Class CStore
                     If objItems.ImportedItemIDExists(lngStoreId, objImportedItem.lngID) = True Then
                         ' The store contains the imported item, if it has been changed, update it.
                         objFileItem.lngID = objItems.GetImportedItemItemID(lngStoreId, objImportedItem.lngID)
-                        obSelectedStore.UpdateItem(objFileItem.lngID, objFileItem.strName, _
+                        objSelectedStore.UpdateItem(objFileItem.lngID, objFileItem.strName, _
                                 objFileItem.decPrice, objFileItem.lngDeptID, _
                                 objFileItem.strPackageType, objFileItem.blnSoldByWeight)
                     Else
                         ' The store lacks the imported item, add it.
-                        objFileItem.lngID = obSelectedStore.AddItem(objFileItem.strName, _
+                        objFileItem.lngID = objSelectedStore.AddItem(objFileItem.strName, _
                                         objFileItem.decPrice, objFileItem.lngDeptID, _
                                         objFileItem.strPackageType, objFileItem.blnSoldByWeight, _
                                         objFileItem.lngImportedItemID)

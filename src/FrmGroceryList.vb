@@ -1423,7 +1423,7 @@ Public Class FrmGroceryList
         Dim objSavedStores As New CSavedStores(objFileStoreItems)
         Dim objStores As CStoreCollection
 
-        Dim stringLastStoreOption As String
+        Dim strLastStoreOption As String
         Dim lngStoreID, lngLastStoreID As Long
         Dim objOptions As COptions
 
@@ -1439,10 +1439,10 @@ Public Class FrmGroceryList
         Else
 
             objOptions = New COptions()
-            stringLastStoreOption = objOptions.GetOption("LastStoreOpened")
-            If IsNumeric(stringLastStoreOption) Then
+            strLastStoreOption = objOptions.GetOption("LastStoreOpened")
+            If IsNumeric(strLastStoreOption) Then
 
-                lngLastStoreID = CLng(stringLastStoreOption)
+                lngLastStoreID = CLng(strLastStoreOption)
 
                 'if the saved store exists, load it
                 If objSavedStores.Exists(lngLastStoreID) Then
@@ -1578,25 +1578,25 @@ Public Class FrmGroceryList
 
         Dim objOptions As New COptions
         Dim objPrntDlg As New System.Windows.Forms.PrintPreviewDialog
-        Dim g_strLargePrint As String
+        Dim strLargePrint As String
 
-        g_strLargePrint = objOptions.GetOption("LargePrint")
+        strLargePrint = objOptions.GetOption("LargePrint")
 
         ' Only the stored text "True" turns large print on.
-        If g_strLargePrint = "True" Then
+        If strLargePrint = "True" Then
             blnLargePrint = True
         Else
             blnLargePrint = False
 
         End If
 
-        Dim objList As New CRptFxGroceryList(objCurrentList, blnLargePrint)
+        Dim objReport As New CRptFxGroceryList(objCurrentList, blnLargePrint)
 
         objPrntDlg.StartPosition = FormStartPosition.CenterParent
         ' The preview takes the main form's size.
         objPrntDlg.Width = Me.Width
         objPrntDlg.Height = Me.Height
-        objPrntDlg.Document = objList.pDoc
+        objPrntDlg.Document = objReport.pDoc
         objPrntDlg.ShowDialog()
         objPrntDlg.Dispose()
 
@@ -2079,23 +2079,23 @@ Public Class FrmGroceryList
         Dim objOptions As New COptions
         Dim objPrntDlg As PrintDialog
 
-        Dim g_strLargePrint As String = objOptions.GetOption("LargePrint")
+        Dim strLargePrint As String = objOptions.GetOption("LargePrint")
 
-        If g_strLargePrint = "True" Then
+        If strLargePrint = "True" Then
             blnIsLargePrint = True
         Else
             blnIsLargePrint = False
 
         End If
 
-        Dim objList As New CRptFxGroceryList(objCurrentList, blnIsLargePrint)
+        Dim objReport As New CRptFxGroceryList(objCurrentList, blnIsLargePrint)
 
 
         objPrntDlg = New PrintDialog
 
-        objPrntDlg.Document = objList.pDoc
+        objPrntDlg.Document = objReport.pDoc
         If objPrntDlg.ShowDialog = Windows.Forms.DialogResult.OK Then
-            objList.pDoc.Print()
+            objReport.pDoc.Print()
             objUndo.SaveNotUndoable()
 
         End If
