@@ -99,7 +99,7 @@ Public Class CStore
     ''' store with no departments gives an empty collection. strName is filled by reference on each
     ''' pass and added before the next read overwrites it.
     ''' </summary>
-    Public Function objGetDeparments(Optional ByVal blnWithHidden As Boolean = False) As CDepartmentCollection
+    Public Function objGetDepartments(Optional ByVal blnWithHidden As Boolean = False) As CDepartmentCollection
         Dim blnShow As Boolean
 
         Dim lngDeptID As Long
@@ -165,7 +165,7 @@ Public Class CStore
         Dim objItem As CItem
 
 
-        objDepartments = objGetDeparments()
+        objDepartments = objGetDepartments()
         For Each objDepartment In objDepartments
             objItemsInDept = objFileStoreItems.GetStoreDeptItemsShown(Me.lngID, objDepartment.lngID)
             For Each objItem In objItemsInDept
@@ -448,7 +448,7 @@ Public Class CStore
 
         Try
             ' Start with the data that needs to be exported.
-            objDepartments = objGetDeparments()
+            objDepartments = objGetDepartments()
 
             '*****************************************************************
             ' Export the text file.
@@ -613,7 +613,7 @@ Public Class CStore
             ' Both collections are read once, before the file, hidden rows included so that a
             ' department or item hidden here is matched rather than added again. New departments
             ' are appended so that items later in the file can map to them.
-            objDepartments = objSelectedStore.objGetDeparments(True)
+            objDepartments = objSelectedStore.objGetDepartments(True)
             objItems = objSelectedStore.objGetAllItems(True)
 
             While objTextFile.Peek <> -1

@@ -38,7 +38,7 @@ Public Class FrmAddEditStoreItem
         Me.chkSoldByWeight.Checked = blnSoldByWeight
         Me.txtUnit.Text = strUnit
 
-        objDepartments = objCurrentStore.objGetDeparments
+        objDepartments = objCurrentStore.objGetDepartments
 
         Me.cboDept.DisplayMember = "strName"
         Me.cboDept.ValueMember = "lngID"
@@ -55,7 +55,7 @@ Public Class FrmAddEditStoreItem
         Me.chkSoldByWeight.Checked = False
         Me.txtUnit.Text = ""
 
-        objDepartments = objCurrentStore.objGetDeparments
+        objDepartments = objCurrentStore.objGetDepartments
 
         Me.cboDept.DisplayMember = "strName"
         Me.cboDept.ValueMember = "lngID"

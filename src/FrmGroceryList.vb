@@ -157,7 +157,7 @@ Public Class FrmGroceryList
     Private Sub FillDepartments()
         'called from dept menu on group box and edit depts menu
 
-        Dim objDepts As CDepartmentCollection = objCurrentStore.objGetDeparments
+        Dim objDepts As CDepartmentCollection = objCurrentStore.objGetDepartments
 
         'add the all depts
         If objDepts.Count > 0 Then
@@ -568,7 +568,7 @@ Public Class FrmGroceryList
         'set dept combo on add item form to default dept if one is selected
         lngDeptParam = cboDepts.SelectedValue
         If lngDeptParam = -1 Then
-            objDepts = objCurrentStore.objGetDeparments
+            objDepts = objCurrentStore.objGetDepartments
             If objDepts.Count > 0 Then
                 objFrmAddEditStoreItem.cboDept.SelectedValue = objDepts.Item(0).lngID
             End If
@@ -811,7 +811,7 @@ Public Class FrmGroceryList
         'the value will be set to the dept before update anyway (strange)
         'so the new combo box value is set to the deleted dept, loading no items in the listbox
         'set the combobox to the original value if it is still in the dept list and has not been hidden, otherwise set it to the first value
-        Dim objDepts As CDepartmentCollection = objCurrentStore.objGetDeparments
+        Dim objDepts As CDepartmentCollection = objCurrentStore.objGetDepartments
         For Each objDept In objDepts
             If objDept.lngID = lngPrevDeptID And objDept.blnShow = True Then
                 cboDepts.SelectedValue = lngPrevDeptID

@@ -21,7 +21,7 @@ Public Class FrmAddEditDepartment
 
     Private Sub LoadDepartments()
         Dim objDepartments As CDepartmentCollection
-        objDepartments = objCurrentStore.objGetDeparments()
+        objDepartments = objCurrentStore.objGetDepartments()
         objDepartments.SortByName()
 
 
@@ -58,7 +58,7 @@ Public Class FrmAddEditDepartment
             Me.lstDepts.DataSource = Nothing
             ' The old binding was cleared just above. The list is rebuilt from the store and
             ' re-sorted so the new department appears in name order.
-            objStoreDepts = objCurrentStore.objGetDeparments()
+            objStoreDepts = objCurrentStore.objGetDepartments()
             objStoreDepts.SortByName()
             Me.lstDepts.DataSource = objStoreDepts
             Me.lstDepts.ValueMember = "lngID"
@@ -94,7 +94,7 @@ Public Class FrmAddEditDepartment
             strName = frmDeptName.txtDepartmentName.Text
             objCurrentStore.UpdateDepartment(objDepartment.lngID, strName)
             Me.lstDepts.DataSource = Nothing
-            objStoreDepts = objCurrentStore.objGetDeparments()
+            objStoreDepts = objCurrentStore.objGetDepartments()
             objStoreDepts.SortByName()
             Me.lstDepts.DataSource = objStoreDepts
             Me.lstDepts.ValueMember = "lngID"
@@ -121,7 +121,7 @@ Public Class FrmAddEditDepartment
         If MsgBox("Delete Department?", MsgBoxStyle.Question + MsgBoxStyle.OkCancel, "Confirm Delete") = MsgBoxResult.Ok Then
             objCurrentStore.HideDepartment(objDepartment.lngID)
             Me.lstDepts.DataSource = Nothing
-            objStoreDepts = objCurrentStore.objGetDeparments()
+            objStoreDepts = objCurrentStore.objGetDepartments()
             objStoreDepts.SortByName()
             Me.lstDepts.DataSource = objStoreDepts
             Me.lstDepts.ValueMember = "lngID"

@@ -50,7 +50,7 @@ Public Class StoreTransferTests
         Assert.NotEqual(objSource.lngID, objCopy.lngID)
         Assert.Equal("Corner Market", objCopy.strName)
         Assert.Equal(objSource.lngID, objCopy.lngImportedStoreID)
-        Assert.Equal(New String() {"Bakery", "Dairy"}, objCopy.objGetDeparments().Cast(Of CDepartment).Select(Function(d) d.strName).ToArray())
+        Assert.Equal(New String() {"Bakery", "Dairy"}, objCopy.objGetDepartments().Cast(Of CDepartment).Select(Function(d) d.strName).ToArray())
         Dim copied As Dictionary(Of String, CItem) = ItemsByName(objCopy)
         Assert.Equal(New String() {"Milk", "Rolls"}, copied.Keys.OrderBy(Function(k) k).ToArray())
         Assert.Equal("Dairy", copied("Milk").strDeptName)
@@ -64,7 +64,7 @@ Public Class StoreTransferTests
         Assert.Equal(objCopy.lngID, ImportOrUpdate(strFile))
 
         Assert.Equal(2, New CSavedStores(objFileStoreItems).objGetStores().Count)
-        Assert.Equal(New String() {"Bakery", "Dairy & Eggs"}, objCopy.objGetDeparments().Cast(Of CDepartment).Select(Function(d) d.strName).ToArray())
+        Assert.Equal(New String() {"Bakery", "Dairy & Eggs"}, objCopy.objGetDepartments().Cast(Of CDepartment).Select(Function(d) d.strName).ToArray())
         Dim updated As Dictionary(Of String, CItem) = ItemsByName(objCopy)
         Assert.Equal(New String() {"Eggs", "Rolls", "Whole Milk"}, updated.Keys.OrderBy(Function(k) k).ToArray())
         Assert.Equal(copied("Milk").lngID, updated("Whole Milk").lngID)
@@ -73,14 +73,14 @@ Public Class StoreTransferTests
 
         ' Rows hidden in the copy are found again, not added anew; a decimal-comma culture neither
         ' splits nor misreads the exported price.
-        objCopy.HideDepartment(objCopy.objGetDeparments().Cast(Of CDepartment).First(Function(d) d.strName = "Bakery").lngID)
+        objCopy.HideDepartment(objCopy.objGetDepartments().Cast(Of CDepartment).First(Function(d) d.strName = "Bakery").lngID)
         objCopy.HideItem(updated("Eggs").lngID)
         InCulture("de-DE", Sub()
                                objSource.UpdateItem(lngMilkID, "Whole Milk", 3.49D, lngDairyID, "Gallon", False)
                                objSource.Export(objSource.lngID, strFile)
                                ImportOrUpdate(strFile)
                            End Sub)
-        Assert.Equal(New String() {"Dairy & Eggs"}, objCopy.objGetDeparments().Cast(Of CDepartment).Select(Function(d) d.strName).ToArray())
+        Assert.Equal(New String() {"Dairy & Eggs"}, objCopy.objGetDepartments().Cast(Of CDepartment).Select(Function(d) d.strName).ToArray())
         Assert.Equal(New String() {"Whole Milk"}, ItemsByName(objCopy).Keys.ToArray())
         Assert.Equal(3.49D, ItemsByName(objCopy)("Whole Milk").decPrice)
     End Sub
