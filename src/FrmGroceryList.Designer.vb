@@ -74,7 +74,7 @@ Partial Class FrmGroceryList
     Friend WithEvents miListIncItemQuantity As System.Windows.Forms.MenuItem
     Friend WithEvents miListDecItemQuantity As System.Windows.Forms.MenuItem
     Friend WithEvents miListDeleteItem As System.Windows.Forms.MenuItem
-    Friend WithEvents miListPrintPrview As System.Windows.Forms.MenuItem
+    Friend WithEvents miListPrintPreview As System.Windows.Forms.MenuItem
     Friend WithEvents miDepartments As System.Windows.Forms.MenuItem
     Friend WithEvents miCut As System.Windows.Forms.MenuItem
     Friend WithEvents miPaste As System.Windows.Forms.MenuItem
@@ -103,26 +103,26 @@ Partial Class FrmGroceryList
     Friend WithEvents MenuItem6 As System.Windows.Forms.MenuItem
     Friend WithEvents mnuAddItemToList As System.Windows.Forms.MenuItem
     Friend WithEvents ListItemsMenu As System.Windows.Forms.ContextMenu
-    Friend WithEvents MenuItem3 As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem4 As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem5 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuListIncItemQuantity As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuListDecItemQuantity As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuListDeleteItem As System.Windows.Forms.MenuItem
     Friend WithEvents miUndo As System.Windows.Forms.MenuItem
     Friend WithEvents MenuItem9 As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem7 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuReport As System.Windows.Forms.MenuItem
     Friend WithEvents miStatistics As System.Windows.Forms.MenuItem
     Friend WithEvents MenuItem8 As System.Windows.Forms.MenuItem
     Friend WithEvents miOptions As System.Windows.Forms.MenuItem
     Friend WithEvents miRegister As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem12 As System.Windows.Forms.MenuItem
+    Friend WithEvents miRegisterEnterNumber As System.Windows.Forms.MenuItem
     Friend WithEvents mnuRegister As System.Windows.Forms.MenuItem
     Friend WithEvents miListEditItem As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem13 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuListEditItem As System.Windows.Forms.MenuItem
     Friend WithEvents tbbEditListItem As System.Windows.Forms.ToolBarButton
     Friend WithEvents lblStoreShowing As System.Windows.Forms.Label
     Friend WithEvents txtSearchBox As System.Windows.Forms.TextBox
     Friend WithEvents lblSearch As System.Windows.Forms.Label
     Friend WithEvents btnClearSearch As System.Windows.Forms.Button
-    Friend WithEvents MenuItem11 As System.Windows.Forms.MenuItem
+    Friend WithEvents miListPrint As System.Windows.Forms.MenuItem
 
     'NOTE: The following procedure is required by the Windows Form Designer
     'It can be modified using the Windows Form Designer.  
@@ -167,17 +167,17 @@ Partial Class FrmGroceryList
         Me.miListOpen = New System.Windows.Forms.MenuItem
         Me.miListDelete = New System.Windows.Forms.MenuItem
         Me.MenuItem14 = New System.Windows.Forms.MenuItem
-        Me.MenuItem11 = New System.Windows.Forms.MenuItem
-        Me.miListPrintPrview = New System.Windows.Forms.MenuItem
+        Me.miListPrint = New System.Windows.Forms.MenuItem
+        Me.miListPrintPreview = New System.Windows.Forms.MenuItem
         Me.MenuItem10 = New System.Windows.Forms.MenuItem
         Me.miListEditItem = New System.Windows.Forms.MenuItem
         Me.miListIncItemQuantity = New System.Windows.Forms.MenuItem
         Me.miListDecItemQuantity = New System.Windows.Forms.MenuItem
         Me.miListDeleteItem = New System.Windows.Forms.MenuItem
-        Me.MenuItem7 = New System.Windows.Forms.MenuItem
+        Me.mnuReport = New System.Windows.Forms.MenuItem
         Me.miStatistics = New System.Windows.Forms.MenuItem
         Me.mnuRegister = New System.Windows.Forms.MenuItem
-        Me.MenuItem12 = New System.Windows.Forms.MenuItem
+        Me.miRegisterEnterNumber = New System.Windows.Forms.MenuItem
         Me.mnuHelp = New System.Windows.Forms.MenuItem
         Me.miContents = New System.Windows.Forms.MenuItem
         Me.miSeperator2 = New System.Windows.Forms.MenuItem
@@ -185,10 +185,10 @@ Partial Class FrmGroceryList
         Me.miRegister = New System.Windows.Forms.MenuItem
         Me.lvwListItems = New System.Windows.Forms.ListView
         Me.ListItemsMenu = New System.Windows.Forms.ContextMenu
-        Me.MenuItem13 = New System.Windows.Forms.MenuItem
-        Me.MenuItem3 = New System.Windows.Forms.MenuItem
-        Me.MenuItem4 = New System.Windows.Forms.MenuItem
-        Me.MenuItem5 = New System.Windows.Forms.MenuItem
+        Me.mnuListEditItem = New System.Windows.Forms.MenuItem
+        Me.mnuListIncItemQuantity = New System.Windows.Forms.MenuItem
+        Me.mnuListDecItemQuantity = New System.Windows.Forms.MenuItem
+        Me.mnuListDeleteItem = New System.Windows.Forms.MenuItem
         Me.lblStoreItems = New System.Windows.Forms.Label
         Me.lblListItems = New System.Windows.Forms.Label
         Me.txtListName = New System.Windows.Forms.TextBox
@@ -298,7 +298,7 @@ Partial Class FrmGroceryList
         '
         'MainMenu1
         '
-        Me.MainMenu1.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuFile, Me.mnuEdit, Me.mnuStore, Me.mnuList, Me.MenuItem7, Me.mnuRegister, Me.mnuHelp})
+        Me.MainMenu1.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuFile, Me.mnuEdit, Me.mnuStore, Me.mnuList, Me.mnuReport, Me.mnuRegister, Me.mnuHelp})
         '
         'mnuFile
         '
@@ -425,7 +425,7 @@ Partial Class FrmGroceryList
         'mnuList
         '
         Me.mnuList.Index = 3
-        Me.mnuList.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.miListNew, Me.miListOpen, Me.miListDelete, Me.MenuItem14, Me.MenuItem11, Me.miListPrintPrview, Me.MenuItem10, Me.miListEditItem, Me.miListIncItemQuantity, Me.miListDecItemQuantity, Me.miListDeleteItem})
+        Me.mnuList.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.miListNew, Me.miListOpen, Me.miListDelete, Me.MenuItem14, Me.miListPrint, Me.miListPrintPreview, Me.MenuItem10, Me.miListEditItem, Me.miListIncItemQuantity, Me.miListDecItemQuantity, Me.miListDeleteItem})
         Me.mnuList.Text = "&List"
         '
         'miListNew
@@ -448,16 +448,16 @@ Partial Class FrmGroceryList
         Me.MenuItem14.Index = 3
         Me.MenuItem14.Text = "-"
         '
-        'MenuItem11
+        'miListPrint
         '
-        Me.MenuItem11.Index = 4
-        Me.MenuItem11.Text = "Print..."
+        Me.miListPrint.Index = 4
+        Me.miListPrint.Text = "Print..."
         '
-        'miListPrintPrview
+        'miListPrintPreview
         '
-        Me.miListPrintPrview.Index = 5
-        Me.miListPrintPrview.Shortcut = System.Windows.Forms.Shortcut.CtrlP
-        Me.miListPrintPrview.Text = "&Print Preview..."
+        Me.miListPrintPreview.Index = 5
+        Me.miListPrintPreview.Shortcut = System.Windows.Forms.Shortcut.CtrlP
+        Me.miListPrintPreview.Text = "&Print Preview..."
         '
         'MenuItem10
         '
@@ -484,11 +484,11 @@ Partial Class FrmGroceryList
         Me.miListDeleteItem.Index = 10
         Me.miListDeleteItem.Text = "Delete Item"
         '
-        'MenuItem7
+        'mnuReport
         '
-        Me.MenuItem7.Index = 4
-        Me.MenuItem7.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.miStatistics})
-        Me.MenuItem7.Text = "Report"
+        Me.mnuReport.Index = 4
+        Me.mnuReport.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.miStatistics})
+        Me.mnuReport.Text = "Report"
         '
         'miStatistics
         '
@@ -498,13 +498,13 @@ Partial Class FrmGroceryList
         'mnuRegister
         '
         Me.mnuRegister.Index = 5
-        Me.mnuRegister.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MenuItem12})
+        Me.mnuRegister.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.miRegisterEnterNumber})
         Me.mnuRegister.Text = "Register"
         '
-        'MenuItem12
+        'miRegisterEnterNumber
         '
-        Me.MenuItem12.Index = 0
-        Me.MenuItem12.Text = "Enter Registration Number..."
+        Me.miRegisterEnterNumber.Index = 0
+        Me.miRegisterEnterNumber.Text = "Enter Registration Number..."
         '
         'mnuHelp
         '
@@ -544,27 +544,27 @@ Partial Class FrmGroceryList
         '
         'ListItemsMenu
         '
-        Me.ListItemsMenu.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MenuItem13, Me.MenuItem3, Me.MenuItem4, Me.MenuItem5})
+        Me.ListItemsMenu.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.mnuListEditItem, Me.mnuListIncItemQuantity, Me.mnuListDecItemQuantity, Me.mnuListDeleteItem})
         '
-        'MenuItem13
+        'mnuListEditItem
         '
-        Me.MenuItem13.Index = 0
-        Me.MenuItem13.Text = "Edit Item"
+        Me.mnuListEditItem.Index = 0
+        Me.mnuListEditItem.Text = "Edit Item"
         '
-        'MenuItem3
+        'mnuListIncItemQuantity
         '
-        Me.MenuItem3.Index = 1
-        Me.MenuItem3.Text = "Increase Item Quantity"
+        Me.mnuListIncItemQuantity.Index = 1
+        Me.mnuListIncItemQuantity.Text = "Increase Item Quantity"
         '
-        'MenuItem4
+        'mnuListDecItemQuantity
         '
-        Me.MenuItem4.Index = 2
-        Me.MenuItem4.Text = "Decreast Item Quantity"
+        Me.mnuListDecItemQuantity.Index = 2
+        Me.mnuListDecItemQuantity.Text = "Decreast Item Quantity"
         '
-        'MenuItem5
+        'mnuListDeleteItem
         '
-        Me.MenuItem5.Index = 3
-        Me.MenuItem5.Text = "Delete Item"
+        Me.mnuListDeleteItem.Index = 3
+        Me.mnuListDeleteItem.Text = "Delete Item"
         '
         'lblStoreItems
         '

@@ -1015,7 +1015,7 @@ Public Class FrmGroceryList
 
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnNewList_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
         HandleListNew()
 
@@ -1568,7 +1568,7 @@ Public Class FrmGroceryList
         End Select
     End Sub
 
-    Private Sub miListPrintPrview_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles miListPrintPrview.Click
+    Private Sub miListPrintPreview_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles miListPrintPreview.Click
         HandleListPrint()
 
     End Sub
@@ -1977,17 +1977,17 @@ Public Class FrmGroceryList
 
     End Sub
 
-    Private Sub MenuItem3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem3.Click
+    Private Sub mnuListIncItemQuantity_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuListIncItemQuantity.Click
         HandleListIncrementQuantity()
 
     End Sub
 
-    Private Sub MenuItem4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem4.Click
+    Private Sub mnuListDecItemQuantity_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuListDecItemQuantity.Click
         HandleListDecrementQuantity()
 
     End Sub
 
-    Private Sub MenuItem5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem5.Click
+    Private Sub mnuListDeleteItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuListDeleteItem.Click
         HandleListDeleteItem()
 
     End Sub
@@ -2059,7 +2059,7 @@ Public Class FrmGroceryList
         End If
     End Sub
 
-    Private Sub MenuItem12_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem12.Click
+    Private Sub miRegisterEnterNumber_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles miRegisterEnterNumber.Click
         Dim objFrmRegister As New FrmRegister
 
         If objFrmRegister.ShowDialog() = Windows.Forms.DialogResult.OK Then
@@ -2073,7 +2073,7 @@ Public Class FrmGroceryList
     ''' Prints directly after the printer dialog; undo is marked not undoable only when printing
     ''' goes ahead.
     ''' </summary>
-    Private Sub MenuItem11_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuItem11.Click
+    Private Sub miListPrint_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles miListPrint.Click
         Dim blnIsLargePrint As Boolean
 
         Dim objOptions As New COptions
@@ -2112,7 +2112,7 @@ Public Class FrmGroceryList
         HandleListItemEdit()
     End Sub
 
-    Private Sub MenuItem13_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem13.Click
+    Private Sub mnuListEditItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuListEditItem.Click
         HandleListItemEdit()
 
     End Sub

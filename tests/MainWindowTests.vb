@@ -459,7 +459,7 @@ Public Class MainWindowTests
                                                       previewed = f
                                                       f.Close()
                                                   End Sub)
-                 w.miListPrintPrview.PerformClick()
+                 w.miListPrintPreview.PerformClick()
              End Sub)
         Assert.NotNull(previewed)
         Assert.NotNull(previewed.Document)
