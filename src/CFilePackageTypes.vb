@@ -36,9 +36,9 @@ Public Class CFilePackageTypes
             ' IDs 1 and 4 give 5.
             lngID = lngHighestID + 1 'Set the value to be used any subsequent ID
             swFileOut = New StreamWriter(c_strDataDirectory & c_strFileName, True) 'Create the StreamWriter with append
-            ' CType(-1, Boolean) is True and is written as True, so a new package type starts
-            ' shown. A comma in the name is dropped, since it separates the fields.
-            swFileOut.WriteLine(lngID & c_strDelimiter & Replace(strName, c_strDelimiter, String.Empty) & c_strDelimiter & CType(-1, Boolean)) 'Add the new record
+            ' A new package type starts shown. A comma in the name is dropped, since it separates
+            ' the fields.
+            swFileOut.WriteLine(lngID & c_strDelimiter & Replace(strName, c_strDelimiter, String.Empty) & c_strDelimiter & True) 'Add the new record
             swFileOut.Close()
             Add = lngID 'Set the return value equal to the ID of the new entry
         Finally

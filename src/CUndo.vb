@@ -44,9 +44,9 @@ Public Class CUndo
             Return m_lngLastAction
         End Get
         Set(ByVal Value As Long)
-            ' Keeps the Undo menu item in step with this value: 0 disables it, any other value
-            ' enables it.
-            If Value = 0 Then
+            ' Keeps the Undo menu item in step with this value: NotUndoable disables it, any other
+            ' value enables it.
+            If Value = Actions.NotUndoable Then
                 m_frmGroceryList.miUndo.Enabled = False
             Else
                 m_frmGroceryList.miUndo.Enabled = True
@@ -60,7 +60,7 @@ Public Class CUndo
     ''' </summary>
     Public Sub New(ByRef form As FrmGroceryList)
         m_frmGroceryList = form
-        Me.lngLastAction = 0
+        Me.lngLastAction = Actions.NotUndoable
     End Sub
 
     ''' <summary>
@@ -93,14 +93,12 @@ Public Class CUndo
             Case Actions.AddItemToList
                 UndoAddItemToList()
         End Select
-        'set lastaction=0
-        Me.lngLastAction = 0
+        Me.lngLastAction = Actions.NotUndoable
 
     End Sub
     '
     Public Sub SaveNotUndoable()
-        'set lastaction=0
-        Me.lngLastAction = 0
+        Me.lngLastAction = Actions.NotUndoable
 
     End Sub
     '

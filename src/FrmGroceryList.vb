@@ -23,8 +23,6 @@ Public Class FrmGroceryList
     Public objFileListItems As CFileListItems2
     Public objFileStoreItems As CFileStoreItems2
 
-    Private Const lngColListItemsDept As Long = 0
-
     Public Sub New()
         MyBase.New()
 
@@ -664,8 +662,8 @@ Public Class FrmGroceryList
         'list item id
         lvwListItems.Columns.Add("List Item ID", 0, HorizontalAlignment.Left)
 
-        lvwListItems.Columns(4).TextAlign = HorizontalAlignment.Right
-        lvwListItems.Columns(2).TextAlign = HorizontalAlignment.Right
+        lvwListItems.Columns(e_ListItemsCols.Price).TextAlign = HorizontalAlignment.Right
+        lvwListItems.Columns(e_ListItemsCols.Quantity).TextAlign = HorizontalAlignment.Right
 
 
     End Sub
